@@ -207,7 +207,9 @@ Public Class jalrador_Account
 
 
     Public Function Save(ByVal strWebUserID As String) As Boolean
+        Dim mobjAccount As New com.zensalio.www.Account.Account
         Try
+            Save = mobjAccount.Save(mobjDS, strWebUserID)
         Catch ex As Exception
             ex.Source = ex.Source + " : jalradorAccount.Save"
             Throw ex

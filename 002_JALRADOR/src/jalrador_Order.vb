@@ -245,7 +245,9 @@ Public Class jalrador_Order
     End Sub
 
     Public Function Save(ByVal strWebUserID As String) As Boolean
+        Dim mobjOrder As New com.zensalio.www.Order.Order
         Try
+            Save = mobjOrder.Save(mobjDS, strWebUserID)
         Catch ex As Exception
             ex.Source = ex.Source + " : jalradorOrder.Save"
             Throw ex

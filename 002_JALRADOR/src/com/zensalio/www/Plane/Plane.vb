@@ -56,7 +56,7 @@ Namespace com.zensalio.www.Plane
         Public Sub New()
             MyBase.New
             ' Goes through the shadowing Url setter below, not straight to the base property.
-            Me.Url = "https://www.zensalio.example/webservicenet/ws_Plane.asmx"
+            Me.Url = ServiceUrl("https://www.zensalio.example/webservicenet/ws_Plane.asmx")
             If (Me.IsLocalFileSystemWebService(Me.Url) = true) Then
                 Me.UseDefaultCredentials = true
                 Me.useDefaultCredentialsSetExplicitly = false

@@ -34,7 +34,7 @@ Namespace com.zensalio.www.Schedule
         '''<remarks/>
         Public Sub New()
             MyBase.New
-            Me.Url = "https://www.zensalio.com/webservicenet/ws_Schedule.asmx"
+            Me.Url = ServiceUrl("https://www.zensalio.com/webservicenet/ws_Schedule.asmx")
             ' The built-in address uses https with no port, so Uri reports 443. That is below
             ' 1024, so the check returns False and the flag is set. Later Url changes therefore
             ' never clear default credentials on their own.

@@ -21,7 +21,7 @@ Namespace com.zensalio.www.WebUser
         
         Public Sub New()
             MyBase.New
-            Me.Url = "https://www.zensalio.example/webservicenet/ws_WebUser.asmx"
+            Me.Url = ServiceUrl("https://www.zensalio.example/webservicenet/ws_WebUser.asmx")
             ' The default address uses https on port 443 and is not localhost, so the Else branch
             ' runs. Credentials then count as explicitly set, and later Url changes leave
             ' UseDefaultCredentials as it is.
@@ -393,48 +393,6 @@ Namespace com.zensalio.www.Pilot
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
     Public Delegate Sub SaveListELDELIXCompletedEventHandler(ByVal sender As Object, ByVal e As SaveListELDELIXCompletedEventArgs)
-End Namespace
-
-Namespace com.zensalio.www.Plane
-    
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
-    Public Delegate Sub Get_By_ForeignKeyCompletedEventHandler(ByVal sender As Object, ByVal e As Get_By_ForeignKeyCompletedEventArgs)
-    
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
-    Public Delegate Sub Get_By_ForeignKey_ELDELIXCompletedEventHandler(ByVal sender As Object, ByVal e As Get_By_ForeignKey_ELDELIXCompletedEventArgs)
-    
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
-    Public Delegate Sub Get_By_EmptyEditSequenceCompletedEventHandler(ByVal sender As Object, ByVal e As Get_By_EmptyEditSequenceCompletedEventArgs)
-    
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
-    Public Delegate Sub Get_By_EmptyEditSequenceAndUserIDCompletedEventHandler(ByVal sender As Object, ByVal e As Get_By_EmptyEditSequenceAndUserIDCompletedEventArgs)
-    
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
-    Public Delegate Sub Get_All_ELDELIXCompletedEventHandler(ByVal sender As Object, ByVal e As Get_All_ELDELIXCompletedEventArgs)
-    
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
-    Public Delegate Sub Get_Dispatches_ELDELIXCompletedEventHandler(ByVal sender As Object, ByVal e As Get_Dispatches_ELDELIXCompletedEventArgs)
-    
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
-    Public Delegate Sub SaveListCompletedEventHandler(ByVal sender As Object, ByVal e As SaveListCompletedEventArgs)
-    
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
-    Public Delegate Sub SaveCheckOutsBatchByForeignKeyELDELIXCompletedEventHandler(ByVal sender As Object, ByVal e As SaveCheckOutsBatchByForeignKeyELDELIXCompletedEventArgs)
-End Namespace
-
-Namespace com.zensalio.www.Schedule
-    
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
-    Public Delegate Sub Get_By_IDCompletedEventHandler(ByVal sender As Object, ByVal e As Get_By_IDCompletedEventArgs)
-    
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
-    Public Delegate Sub Get_ForTotalFBOCompletedEventHandler(ByVal sender As Object, ByVal e As Get_ForTotalFBOCompletedEventArgs)
-    
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
-    Public Delegate Sub SaveForTotalFBOCompletedEventHandler(ByVal sender As Object, ByVal e As SaveForTotalFBOCompletedEventArgs)
-    
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
-    Public Delegate Sub SaveSetConfirmedForTotalFBOCompletedEventHandler(ByVal sender As Object, ByVal e As SaveSetConfirmedForTotalFBOCompletedEventArgs)
 End Namespace
 
 Namespace com.zensalio.www.WebUser
