@@ -23,30 +23,49 @@ gui() {
     if [ -n "${DISPLAY:-}" ]; then "$@"; else xvfb-run -a -s "-screen 0 1024x768x24" "$@"; fi
 }
 
+# The ZensaLio stand-in on port $1, keeping its data in $2; it stops when this script ends.
+# Where one already listens on that port, that one is used.
+start_zensalio() {
+    (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null && return
+    dotnet stubs/zensalio/bin/Debug/net10.0/ZensaLioStandIn.dll "$1" "$2" &
+    trap "kill $! 2>/dev/null" EXIT
+    wait_port "$1"
+}
+
+wait_port() {
+    for _ in $(seq 100); do
+        (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null && return
+        sleep 0.2
+    done
+    echo "nothing listens on port $1" >&2
+    exit 1
+}
+
 export MONO_IOMAP=all
 
 case "${1:-}" in
 test)
     install
     build
-    runner=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')nunit.consolerunner/3.16.3/tools/nunit3-console.exe
-    status=0
-    xvfb-run -a -s "-screen 0 1024x768x24" mono "$runner" Tests/bin/Debug/net48/Tests.dll \
-        --inprocess --work=Tests/bin --noheader | tee Tests/bin/console.txt || status=$?
-    grep -o 'Passed: [0-9]*, Failed: [0-9]*' Tests/bin/console.txt | sed 's/Passed: \([0-9]*\), Failed: \([0-9]*\)/\1 passed, \2 failed/'
-    exit $status
+    data=$(mktemp -d)
+    start_zensalio 18081 "$data/zensalio.xml"
+    xvfb-run -a -s "-screen 0 1024x768x24" mono Tests/bin/Debug/net48/Tests.exe "${2:-}"
     ;;
 interface)
     install
     build
+    mkdir -p .standins
+    start_zensalio 8081 "$root/.standins/zensalio.xml"
     cd 003_InterfaceNet/src/bin/Debug/net48
     gui mono InterfaceNet.exe
     ;;
 service)
     install
     build
+    mkdir -p .standins
+    start_zensalio 8081 "$root/.standins/zensalio.xml"
     cd 004_SyncService/src/bin/Debug/net48
-    exec mono-service --no-daemon SyncService.exe
+    mono-service --no-daemon SyncService.exe
     ;;
 *)
     sed -n '2,4p' "$0"
