@@ -28,7 +28,17 @@ gui() {
 start_zensalio() {
     (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null && return
     dotnet stubs/zensalio/bin/Debug/net10.0/ZensaLioStandIn.dll "$1" "$2" &
-    trap "kill $! 2>/dev/null" EXIT
+    pids="${pids:-} $!"
+    trap "kill $pids 2>/dev/null" EXIT
+    wait_port "$1"
+}
+
+# The SQL Server stand-in on port $1, keeping its databases in folder $2, for login $3 / $4.
+start_sqlserver() {
+    (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null && return
+    dotnet stubs/sqlserver/bin/Debug/net10.0/SqlServerStandIn.dll "$@" &
+    pids="${pids:-} $!"
+    trap "kill $pids 2>/dev/null" EXIT
     wait_port "$1"
 }
 
@@ -49,6 +59,7 @@ test)
     build
     data=$(mktemp -d)
     start_zensalio 18081 "$data/zensalio.xml"
+    start_sqlserver 14330 "$data/sqlserver" sa 'Stand-in#1'
     xvfb-run -a -s "-screen 0 1024x768x24" mono Tests/bin/Debug/net48/Tests.exe "${2:-}"
     ;;
 interface)
@@ -56,6 +67,7 @@ interface)
     build
     mkdir -p .standins
     start_zensalio 8081 "$root/.standins/zensalio.xml"
+    start_sqlserver 1433 "$root/.standins/sqlserver" sa 'Eldelix#1'
     cd 003_InterfaceNet/src/bin/Debug/net48
     gui mono InterfaceNet.exe
     ;;
@@ -64,6 +76,7 @@ service)
     build
     mkdir -p .standins
     start_zensalio 8081 "$root/.standins/zensalio.xml"
+    start_sqlserver 1433 "$root/.standins/sqlserver" sa 'Eldelix#1'
     cd 004_SyncService/src/bin/Debug/net48
     mono-service --no-daemon SyncService.exe
     ;;
