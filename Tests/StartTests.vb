@@ -1,4 +1,3 @@
-Imports System.IO
 Imports IxreNix
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
@@ -6,8 +5,7 @@ Public Class StartTests
 
     <SetUp>
     Public Sub ClearState()
-        Dim strFile As String = Configuration.ConfigurationManager.AppSettings("StateFile")
-        If File.Exists(strFile) Then File.Delete(strFile)
+        ClearSettings()
     End Sub
 
     <Test>

@@ -133,7 +133,7 @@ Public Class frmSetup
         ' The string is built from the same text boxes used by Connect plus the selected database.
         ' It is also copied to g_strELDELIXConnectionString so later database calls use it without a
         ' restart.
-        g_objAppSettings.ELDELIXConnectionString = "Data Source=" & txtMachineName.Text & ";Initial Catalog=" & cmbDatabases.SelectedItem & ";Trusted_Connection=yes;User Id=" & txtELDELIXSignOn.Text & ";Password=" & txtELDELIXPassword.Text & ";Connect Timeout=30"
+        g_objAppSettings.ELDELIXConnectionString = "Data Source=" & txtMachineName.Text & ";Initial Catalog=" & cmbDatabases.SelectedItem & ";User Id=" & txtELDELIXSignOn.Text & ";Password=" & txtELDELIXPassword.Text & ";Connect Timeout=30"
 
         'Save the settings
         g_objAppSettings.SaveState()

@@ -146,6 +146,7 @@ Public Class dbo_Pilot
                 ' A new DataAccessNet is made for each row.
                 objDA = New DataAccessNet(m_objAppSettings.ELDELIXConnectionString)
                 If strTempID = 0 Then
+                    objRetColl = objDA.ExecuteSP("spInsertCustEmpPilot", objParam)
                 Else
                     objRetColl = objDA.ExecuteSP("spUpdateCustEmpPilot", objParam)
                 End If

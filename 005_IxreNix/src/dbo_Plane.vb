@@ -233,10 +233,10 @@ Public Class dbo_Plane
                     For intColumnCounter = 0 To drNew.Table.Columns.Count - 1
                         drNew.Item(intColumnCounter) = dsTemp.Tables(0).Rows(0).Item(intColumnCounter)
                     Next
+                    ' Appends the fetched row after the rows already held, so repeated calls build
+                    ' up a list of aircraft.
+                    m_objDS.Tables(0).Rows.Add(drNew)
                 End If
-                ' Appends the fetched row after the rows already held, so repeated calls build up
-                ' a list of aircraft.
-                m_objDS.Tables(0).Rows.Add(drNew)
             End If
 
             Return dsTemp

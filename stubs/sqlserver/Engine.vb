@@ -66,7 +66,6 @@ Public Class Engine
         objConnection = New SqliteConnection(New SqliteConnectionStringBuilder With {.DataSource = FileOf(strName), .Mode = enmMode}.ToString())
         objConnection.Open()
         objConnection.CreateFunction("getdate", Function() Now.ToString("yyyy-MM-dd HH:mm:ss.fff"), False)
-        objConnection.CreateFunction("isnull", Function(a As Object, b As Object) If(a Is Nothing OrElse IsDBNull(a), b, a))
         objConnection.CreateFunction("len", Function(a As String) If(a Is Nothing, Nothing, CObj(CLng(a.TrimEnd().Length))))
         objConnection.CreateFunction("scope_identity", Function() Current.Identity, False)
         objConnection.CreateFunction("object_id", Function(a As String) ObjectID(objConnection, a), False)
@@ -226,6 +225,10 @@ Public Class Session
                 RunChange(CType(objStatement, DataModificationStatement), colScope)
             Case TypeOf objStatement Is CreateTableStatement
                 CreateTable(objStatement)
+            Case TypeOf objStatement Is ViewStatementBody
+                Dim objView As ViewStatementBody = objStatement
+                If TypeOf objStatement Is CreateOrAlterViewStatement Then Engine.Run(Db, "DROP VIEW IF EXISTS [" & objView.SchemaObjectName.BaseIdentifier.Value & "]")
+                Engine.Run(Db, "CREATE VIEW [" & objView.SchemaObjectName.BaseIdentifier.Value & "] AS " & Text(objView.SelectStatement, Nothing))
             Case TypeOf objStatement Is ProcedureStatementBody
                 Store(CType(objStatement, ProcedureStatementBody).ProcedureReference.Name.BaseIdentifier.Value, "P", "", "", objStatement)
             Case TypeOf objStatement Is TriggerStatementBody
@@ -514,6 +517,8 @@ Public Class Session
                 Case TSqlTokenType.Identifier, TSqlTokenType.QuotedIdentifier
                     If objNext IsNot Nothing AndAlso objNext.TokenType = TSqlTokenType.Dot AndAlso objToken.Text.Trim("["c, "]"c).Equals("dbo", StringComparison.OrdinalIgnoreCase) Then
                         intIndex += 1
+                    ElseIf objToken.Text.Equals("ISNULL", StringComparison.OrdinalIgnoreCase) Then
+                        objText.Append("ifnull")
                     Else
                         objText.Append(objToken.Text)
                     End If
