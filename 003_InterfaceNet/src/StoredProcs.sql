@@ -28,8 +28,8 @@ CREATE OR ALTER VIEW vwZensaLioRsvResv AS
     SELECT r.RsvResvID, r.ReservedObjectID, r.ReservedObjectIsAircraft, r.StartDateTime, r.EndDateTime, r.CustomerID,
            r.PilotID, r.DualReservationOtherID, r.RsvStatus, r.Notes,
            CASE WHEN r.ReservedObjectIsAircraft = 1 THEN r.ReservedObjectID END AS PlaneID,
-           CASE WHEN r.ReservedObjectIsAircraft = 1 THEN NULL ELSE r.ReservedObjectID END AS InstructorID,
-           CAST(NULL AS int) AS MechanicID, a.LocationID AS PlaneLocationID, e.LocationID AS InstructorLocationID,
+           CASE WHEN r.ReservedObjectIsAircraft = 1 THEN 0 ELSE r.ReservedObjectID END AS InstructorID,
+           0 AS MechanicID, a.LocationID AS PlaneLocationID, e.LocationID AS InstructorLocationID,
            CAST(NULL AS int) AS MechanicLocationID
     FROM RsvResv r
     LEFT JOIN Aircraft a ON r.ReservedObjectIsAircraft = 1 AND a.AircraftID = r.ReservedObjectID

@@ -154,8 +154,8 @@ Module ZensaLioStandIn
         Dim objCheckOuts As DataTable = m_objData.Tables("CheckOut")
         If objDS.Tables.Count = 0 Then Return
         For Each objRow As DataRow In objDS.Tables(0).Rows
-            Dim objPilot = m_objData.Tables("Pilot").Select("CompanyID = " & intCompany).FirstOrDefault(Function(r) Text(r, "ForeignKey") = Text(objRow, "PilotID"))
-            Dim objPlane = m_objData.Tables("Plane").Select("CompanyID = " & intCompany).FirstOrDefault(Function(r) Text(r, "ForeignKey") = Text(objRow, "AircraftID"))
+            Dim objPilot = Linked("Pilot", intCompany, Text(objRow, "PilotID"))
+            Dim objPlane = Linked("Plane", intCompany, Text(objRow, "AircraftID"))
             If objPilot Is Nothing OrElse objPlane Is Nothing Then Continue For
             Dim objCheckOut = objCheckOuts.Select("PilotID = " & objPilot("ID").ToString() & " AND PlaneID = " & objPlane("ID").ToString()).FirstOrDefault()
             If objRow.Table.Columns.Contains("Deleted") AndAlso Text(objRow, "Deleted") <> "" AndAlso Convert.ToBoolean(objRow("Deleted")) Then
@@ -174,7 +174,28 @@ Module ZensaLioStandIn
         For Each objRow As DataRow In m_objData.Tables(strTable).Rows
             If (intCompany = -1 OrElse CInt(objRow("CompanyID")) = intCompany) AndAlso objTest(objRow) Then objTable.ImportRow(objRow)
         Next
+        If strTable = "Schedule" Then
+            ' An event names its pilot, instructor and plane by their ELDELIX keys; their names and
+            ' the pilot's location come from those records.
+            For Each objEvent As DataRow In objTable.Rows
+                Dim objPilot = Linked("Pilot", intCompany, Text(objEvent, "PilotID"))
+                Dim objInstructor = Linked("Pilot", intCompany, Text(objEvent, "InstructorID"))
+                Dim objPlane = Linked("Plane", intCompany, Text(objEvent, "PlaneID"))
+                If objPilot IsNot Nothing Then
+                    objEvent("PilotLocationID") = objPilot("TotalFBOLocationID")
+                    objEvent("PilotName") = Text(objPilot, "FirstName") & " " & Text(objPilot, "LastName")
+                End If
+                If objInstructor IsNot Nothing Then objEvent("InstructorName") = Text(objInstructor, "FirstName") & " " & Text(objInstructor, "LastName")
+                If objPlane IsNot Nothing Then objEvent("PlaneDescriptor") = Text(objPlane, "TailNumber")
+            Next
+            objTable.AcceptChanges()
+        End If
         Return objDS
+    End Function
+
+    Private Function Linked(ByVal strTable As String, ByVal intCompany As Integer, ByVal strForeignKey As String) As DataRow
+        If strForeignKey = "" Then Return Nothing
+        Return m_objData.Tables(strTable).Select("CompanyID = " & intCompany).FirstOrDefault(Function(r) Text(r, "ForeignKey") = strForeignKey)
     End Function
 
     Private Function DataSetArg(ByVal objCall As XElement) As DataSet
