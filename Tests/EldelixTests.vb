@@ -26,6 +26,7 @@ Public Class EldelixTests
         objPilot.RatingSolo = 1
         Assert.That(objPilot.Save(), [Is].True)
         Dim intNewID As Integer = CInt(objPilot.PilotLnkID)
+        Assert.That(Eldelix("SELECT c.LastName FROM Pilots p JOIN Customers c ON c.CustomerID = p.CustomerID WHERE p.PilotID = " & intNewID).Rows(0)(0), [Is].EqualTo("New"))
 
         Dim objNew As New dbo_Pilot
         objNew.Get_By_ID(intNewID, EldelixConnection)
@@ -62,12 +63,19 @@ Public Class EldelixTests
         objPlane.AircraftID = ""
         objPlane.AircraftNumber = "N404ZL"
         objPlane.AircraftMake = "Mooney"
+        objPlane.AircraftTypeID = 1
+        objPlane.RentalListPrice = 99
+        objPlane.EmptyWeight = 1700
+        objPlane.LongMoment = 80
+        objPlane.UseFulLoad = 900
         Assert.That(objPlane.Save(), [Is].True)
         Dim strID As String = objPlane.AircraftID
-        Assert.That(strID, [Is].Not.Empty)
+        Assert.That(Eldelix("SELECT AircraftNumber FROM Aircraft WHERE AircraftID = " & strID).Rows(0)(0), [Is].EqualTo("N404ZL"))
 
         objPlane.AircraftModel = "M20J"
         objPlane.HobbsTime = 12.5
+        objPlane.Tach1 = 10
+        objPlane.Tach2 = 0
         objPlane.Save()
         objPlane.SaveMaintTimes()
 

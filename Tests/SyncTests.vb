@@ -60,14 +60,8 @@ Public Class SyncTests
 
         Assert.That(Status(), [Is].EqualTo("Sync Successfull..."))
         Assert.That({objSync.lblSync0, objSync.lblSync1, objSync.lblSync6, objSync.lblSync4, objSync.lblSync2, objSync.lblSync3}.Select(Function(l) IsDate(l.Text)), [Is].All.True)
-        Dim objPilot As New jalrador_Pilot
-        objPilot.Get_By_ForeignKey_ELDELIX("2", m_strWebUserID)
-        objPilot.CurrentRecord = 0
-        Assert.That(objPilot.City, [Is].EqualTo("Decatur"))
-        objPlane = New jalrador_Plane
-        objPlane.Get_By_ForeignKey_ELDELIX("1", m_strWebUserID)
-        objPlane.CurrentRecord = 0
-        Assert.That(objPlane.Model, [Is].EqualTo("172SP"))
+        Assert.That(New jalrador_Pilot().Get_By_ForeignKey_ELDELIX("2", m_strWebUserID).Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("City")), Has.Member("Decatur"))
+        Assert.That(New jalrador_Plane().Get_By_ForeignKey_ELDELIX("1", m_strWebUserID).Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("Model")), Has.Member("172SP"))
         Dim objZensaLio As New DataSet
         objZensaLio.ReadXml(Environment.GetEnvironmentVariable("ZENSALIO_DATA"))
         Assert.That(objZensaLio.Tables("CheckOut").Select("PilotID = 2 AND PlaneID = 1").Length, [Is].EqualTo(1))

@@ -10,8 +10,16 @@ Module Ui
         Return CType(objForm.Controls.Find(strName, True).Single(), T)
     End Function
 
+    ''' <summary>Brings the button's tab to the front, as a user would, and clicks it.</summary>
     Friend Sub Click(ByVal objForm As Control, ByVal strButton As String)
-        Find(Of Button)(objForm, strButton).PerformClick()
+        Dim objButton As Button = Find(Of Button)(objForm, strButton)
+        Dim objParent As Control = objButton.Parent
+        While objParent IsNot Nothing
+            If TypeOf objParent Is TabPage Then CType(objParent.Parent, TabControl).SelectedTab = objParent
+            objParent = objParent.Parent
+        End While
+        Application.DoEvents()
+        objButton.PerformClick()
         Application.DoEvents()
     End Sub
 
@@ -34,8 +42,23 @@ Module Ui
         Return colSaid
     End Function
 
+    Friend Sub CloseAll()
+        For Each objForm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            objForm.Close()
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Starts InterfaceNet's main window, as the program starts it.</summary>
+    Friend Function StartMain() As InterfaceNet.mdiMain
+        Dim objMain As New InterfaceNet.mdiMain
+        objMain.Show()
+        Application.DoEvents()
+        Return objMain
+    End Function
+
     ''' <summary>The open window of a type, as the program left it.</summary>
-    Friend Function Opened(Of T As Form)() As T
+    Friend Function Opened(Of T As Form)(Optional ByVal objMain As Form = Nothing) As T
         Return Application.OpenForms.OfType(Of T).Last()
     End Function
 

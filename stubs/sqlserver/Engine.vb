@@ -422,11 +422,13 @@ Public Class Session
             If strAction = "Insert" Then Engine.Run(Db, "DROP TABLE IF EXISTS temp.deleted; CREATE TEMP TABLE deleted AS SELECT * FROM main.[" & strTable & "] WHERE 0")
             Engine.Run(Db, "DROP TABLE IF EXISTS temp.inserted; CREATE TEMP TABLE inserted AS SELECT * FROM main.[" & strTable & "] WHERE " & If(strAction = "Delete", "0", strRowIDs))
             Dim intRowCount As Integer = m_intRowCount
+            Dim objIdentity As Object = Identity
             For Each objTrigger As TriggerStatementBody In colTriggers
                 Execute(objTrigger.StatementList.Statements, New Dictionary(Of String, Variable)(StringComparer.OrdinalIgnoreCase), New List(Of ResultSet))
             Next
             Engine.Run(Db, "DROP TABLE temp.inserted; DROP TABLE temp.deleted")
             m_intRowCount = intRowCount
+            Identity = objIdentity
         End If
     End Sub
 
