@@ -8,6 +8,11 @@ Public Class SyncTests
     Private m_strWebUserID As String
     Private ReadOnly m_strTomorrow As String = Now.AddDays(1).ToString("MM/dd/yyyy")
 
+    <TearDown>
+    Public Sub CloseWindows()
+        CloseAll()
+    End Sub
+
     <SetUp>
     Public Sub Settings()
         m_strWebUserID = SaveSettings().WebUserID
@@ -16,20 +21,19 @@ Public Class SyncTests
         Next
     End Sub
 
-    ''' <summary>Opens Daily Processing > Sync, checks the given steps and clicks Sync.</summary>
-    Friend Shared Function Sync(ByVal ParamArray intSteps() As Integer) As frmSync
-        Dim objMain As New mdiMain
-        objMain.Show()
-        Application.DoEvents()
-        objMain.Menu.MenuItems(1).MenuItems(0).PerformClick()
+    ''' <summary>
+    ''' Opens Daily Processing > Sync, checks the given steps and clicks Sync. Returns what message
+    ''' boxes said.
+    ''' </summary>
+    Friend Shared Function Sync(ByVal ParamArray intSteps() As Integer) As List(Of String)
+        StartMain().Menu.MenuItems(1).MenuItems(0).PerformClick()
         Dim objSync As frmSync = Opened(Of frmSync)()
         For intStep As Integer = 0 To 6
             Find(Of CheckBox)(objSync, "chkSync" & intStep).Checked = intSteps.Contains(intStep)
         Next
         Dim colSaid As List(Of String) = Answering(DialogResult.OK, Sub() objSync.cmdExecuteFullSync.PerformClick())
         Application.DoEvents()
-        If colSaid.Count > 0 Then Assert.Fail(String.Join(" | ", colSaid) & If(IO.File.Exists(ErrorLog), IO.File.ReadAllText(ErrorLog), ""))
-        Return objSync
+        Return colSaid
     End Function
 
     Friend Shared Function Status() As String
@@ -56,7 +60,8 @@ Public Class SyncTests
         objPlane.SaveList(m_strWebUserID)
         ZensaLioTests.AddEvents(m_strWebUserID, m_strTomorrow, {New Object() {1, 101, 103, "06:15:00", "07:45:00", 0}})
 
-        Dim objSync As frmSync = Sync(0, 1, 2, 3, 4, 5, 6)
+        Assert.That(Sync(0, 1, 2, 3, 4, 5, 6), [Is].Empty)
+        Dim objSync As frmSync = Opened(Of frmSync)()
 
         Assert.That(Status(), [Is].EqualTo("Sync Successfull..."))
         Assert.That({objSync.lblSync0, objSync.lblSync1, objSync.lblSync6, objSync.lblSync4, objSync.lblSync2, objSync.lblSync3}.Select(Function(l) IsDate(l.Text)), [Is].All.True)
@@ -73,7 +78,7 @@ Public Class SyncTests
 
         ' Confirmed in ELDELIX, the dispatch confirms its ZensaLio event.
         Eldelix("UPDATE Disp SET Pending = 0 WHERE DispID = " & strDispID)
-        Sync(5)
+        Assert.That(Sync(5), [Is].Empty)
         Assert.That(Status(), [Is].EqualTo("Sync Successfull..."))
         Assert.That(Dispatched()("Confirmed"), [Is].EqualTo(1))
     End Sub
