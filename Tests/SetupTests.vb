@@ -119,6 +119,8 @@ Public Class SetupTests
         Dim Planes = Function(strForeignKey As String) New jalrador_Plane().Get_By_ForeignKey_ELDELIX(strForeignKey, strWebUserID).Tables(0).Rows.Count
         Dim intBaker As Integer = Count("1")
         Dim intNorth As Integer = Count("4")
+        Dim intN101 As Integer = Planes("1")
+        Dim intN303 As Integer = Planes("3")
         Dim objSetup As frmSetup = OpenSetup()
         Dim Import = Function(strLocation As String) As List(Of String)
                          Find(Of TextBox)(objSetup, "txtLocationID").Text = strLocation
@@ -130,10 +132,10 @@ Public Class SetupTests
 
         Assert.That(Import("2"), Has.None.Contains("error"))
         Assert.That(SyncTests.Status(), [Is].EqualTo("Sync Successfull..."))
-        Assert.That({Count("1"), Count("4"), Planes("1"), Planes("3")}, [Is].EqualTo({intBaker, intNorth + 1, 1, 1}))
+        Assert.That({Count("1"), Count("4"), Planes("1"), Planes("3")}, [Is].EqualTo({intBaker, intNorth + 1, intN101, intN303 + 1}))
 
         Assert.That(Import("0"), Has.None.Contains("error"))
-        Assert.That({Count("1"), Count("4"), Planes("1")}, [Is].EqualTo({intBaker + 1, intNorth + 2, 2}))
+        Assert.That({Count("1"), Count("4"), Planes("1")}, [Is].EqualTo({intBaker + 1, intNorth + 2, intN101 + 1}))
         Dim objZensaLio As New DataSet
         objZensaLio.ReadXml(Environment.GetEnvironmentVariable("ZENSALIO_DATA"))
         Assert.That(objZensaLio.Tables("CheckOut").Select("PilotID = 2 AND PlaneID = 2").Length, [Is].EqualTo(1))

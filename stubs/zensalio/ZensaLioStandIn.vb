@@ -83,10 +83,12 @@ Module ZensaLioStandIn
             Case "Get_By_ID"
                 Return Rows(strService, intCompany, Function(r) Text(r, "ID") = Arg("lngID"))
             Case "Get_ForTotalFBO"
-                ' The events in the window not yet synced: dispatch reads EditSequence, the
-                ' schedule EditSequence2.
-                Dim strMark As String = If(CBool(Arg("blnDispatch")), "EditSequence", "EditSequence2")
-                Return Rows(strService, intCompany, Function(r) Text(r, strMark) = "" AndAlso Time(r, "StartDateTime") >= ToDate(Arg("strStartDateTime")) AndAlso Time(r, "StartDateTime") <= ToDate(Arg("strEndDateTime")))
+                ' The events in the window not yet synced: dispatch reads EditSequence and
+                ' ForeignKey, the schedule EditSequence2 and ForeignKey2. A deleted event that
+                ' never reached ELDELIX has nothing to sync.
+                Dim strSide As String = If(CBool(Arg("blnDispatch")), "", "2")
+                Return Rows(strService, intCompany, Function(r) Text(r, "EditSequence" & strSide) = "" AndAlso Not (Text(r, "Deleted") = "1" AndAlso Text(r, "ForeignKey" & strSide) = "") _
+                    AndAlso Time(r, "StartDateTime") >= ToDate(Arg("strStartDateTime")) AndAlso Time(r, "StartDateTime") <= ToDate(Arg("strEndDateTime")))
             Case "ResetEditSequence"
                 For Each objRow As DataRow In m_objData.Tables(strService).Select("CompanyID = " & intCompany)
                     If Text(objRow, "EditSequence") = "" AndAlso Time(objRow, "UpdateDateTime") >= ToDate(Arg("strFromDateTime")) Then objRow("EditSequence") = objRow("ID")
@@ -119,8 +121,8 @@ Module ZensaLioStandIn
     End Function
 
     ''' <summary>
-    ''' Adds a row, or updates the one it came from: a changed row by its ID, a new schedule event
-    ''' by its ForeignKey2 (the ELDELIX reservation). Only the values sent are copied.
+    ''' Adds a row, or updates the one it came from: a changed row by its ID, with all its values,
+    ''' or a new schedule event by its ForeignKey2 (the ELDELIX reservation), with the values set.
     ''' </summary>
     Private Sub SaveRow(ByVal objTable As DataTable, ByVal intCompany As Integer, ByVal objSent As DataRow)
         Dim objTarget As DataRow = Nothing
@@ -138,8 +140,8 @@ Module ZensaLioStandIn
         For Each objColumn As DataColumn In objSent.Table.Columns
             Dim objValue As Object = objSent(objColumn)
             If objTable.Columns.Contains(objColumn.ColumnName) AndAlso objColumn.ColumnName <> "ID" AndAlso objColumn.ColumnName <> "CompanyID" _
-                    AndAlso Not IsDBNull(objValue) AndAlso Not (objValue.ToString() = "" AndAlso objTable.Columns(objColumn.ColumnName).DataType IsNot GetType(String)) Then
-                If objColumn.ColumnName.EndsWith("DateTime") AndAlso objValue.ToString() <> "" Then objValue = ToDate(objValue.ToString()).ToString("yyyy-MM-dd HH:mm:ss")
+                    AndAlso Not (IsDBNull(objValue) AndAlso objSent.RowState = DataRowState.Added) AndAlso Not (objValue.ToString() = "" AndAlso objTable.Columns(objColumn.ColumnName).DataType IsNot GetType(String)) Then
+                If objColumn.ColumnName.EndsWith("DateTime") AndAlso Not IsDBNull(objValue) AndAlso objValue.ToString() <> "" Then objValue = ToDate(objValue.ToString()).ToString("yyyy-MM-dd HH:mm:ss")
                 objTarget(objColumn.ColumnName) = objValue
             End If
         Next
