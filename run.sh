@@ -58,7 +58,7 @@ test)
     install
     build
     data=$(mktemp -d)
-    export ZENSALIO_DATA="$data/zensalio.xml"
+    export ZENSALIO_DATA="$data/zensalio.xml" MONO_EVENTLOG_TYPE="local:$data/eventlog"
     start_zensalio 18081 "$ZENSALIO_DATA"
     start_sqlserver 14330 "$data/sqlserver" sa 'Stand-in#1'
     xvfb-run -a -s "-screen 0 1024x768x24" mono Tests/bin/Debug/net48/Tests.exe "${2:-}"
