@@ -78,6 +78,8 @@ service)
     mkdir -p .standins
     start_zensalio 8081 "$root/.standins/zensalio.xml"
     start_sqlserver 1433 "$root/.standins/sqlserver" sa 'Eldelix#1'
+    mkdir -p .standins/eventlog
+    export MONO_EVENTLOG_TYPE="local:$root/.standins/eventlog"
     cd 004_SyncService/src/bin/Debug/net48
     mono-service --no-daemon SyncService.exe
     ;;

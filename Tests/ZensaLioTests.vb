@@ -125,4 +125,88 @@ Public Class ZensaLioTests
         Assert.That(objSchedule.Get_ForTotalFBOSchedule("03/06/2031 00:00:00", "03/06/2031 23:59:59", strWebUserID).Tables(0).Rows.Count, [Is].EqualTo(250))
     End Sub
 
+    <Test>
+    Public Sub LoadersTheSyncDoesNotUseReadTheCompanysRecords()
+        Dim strWebUserID As String = SignOn()
+        Dim objPilot As New jalrador_Pilot
+        objPilot.Get_By_ForeignKey("2", strWebUserID)
+        objPilot.CurrentRecord = 0
+        Assert.That(objPilot.LastName, [Is].EqualTo("Dunn"))
+        objPilot.Get_By_EmptyEditSequence(strWebUserID)
+        Assert.That(objPilot.RecordCount, [Is].GreaterThan(0))
+        Dim objPlane As New jalrador_Plane
+        objPlane.Get_By_ForeignKey("1", strWebUserID)
+        objPlane.CurrentRecord = 0
+        Assert.That(objPlane.TailNumber, [Is].EqualTo("N101ZL"))
+        Assert.That(New jalrador_Schedule().Get_By_ID(1, strWebUserID).Tables(0).Rows(0)("Notes"), [Is].EqualTo("Pattern work"))
+    End Sub
+
+    <Test>
+    Public Sub PartyWorksOnTheCallersTable()
+        Dim objTable As New DataTable
+        For Each strColumn As String In {"ID", "TypeID", "CompanyID"}
+            objTable.Columns.Add(strColumn, GetType(Long))
+        Next
+        Dim objParty As New Party(objTable)
+        objParty.AddNew()
+        objParty.AddNew()
+        objParty.CurrentRecord = 1
+        objParty.ID = 42
+        objParty.TypeID = Party.enumPartyType.ePlane
+
+        Assert.That(objParty.RecordCount, [Is].EqualTo(2))
+        Assert.That(objTable.Rows(1).ItemArray.Take(2), [Is].EqualTo({42L, 2L}))
+    End Sub
+
+    <Test>
+    Public Sub AccountTransactionIsSavedFoundByUpdateTimeAndReset()
+        Dim strWebUserID As String = SignOn()
+        Dim strBefore As String = Now.AddSeconds(-1).ToString("MM/dd/yyyy HH:mm:ss")
+        Dim objAccount As New jalrador_Account
+        objAccount.Get_By_EmptyEditSequence("01/01/2000", strWebUserID)
+        objAccount.CurrentRecord = 0
+        objAccount.TransDescription = "Block time refund"
+        Assert.That(objAccount.Save(strWebUserID), [Is].True)
+
+        Dim objFound As New jalrador_Account
+        objFound.Get_By_UpdateDateTime(strBefore, strWebUserID)
+        objFound.CurrentRecord = 0
+        Assert.That({objFound.RecordCount.ToString(), objFound.TransDescription}, [Is].EqualTo({"1", "Block time refund"}))
+
+        Assert.That(objFound.ResetEditSequence(strBefore, strWebUserID), [Is].True)
+        objFound.Get_By_EmptyEditSequence(strBefore, strWebUserID)
+        Assert.That(objFound.RecordCount, [Is].EqualTo(0))
+        objFound.Get_PaymentTypes()
+        objFound.CurrentRecord = 2
+        Assert.That({objFound.RecordCount.ToString(), objFound.PaymentTypeDescription}, [Is].EqualTo({"3", "Credit Card"}))
+    End Sub
+
+    <Test>
+    Public Sub OrderIsAddedFoundByUpdateTimeAndReset()
+        Dim strWebUserID As String = SignOn()
+        Dim strBefore As String = Now.AddSeconds(-1).ToString("MM/dd/yyyy HH:mm:ss")
+        Dim objOrder As New jalrador_Order
+        objOrder.Get_By_UpdateDateTime("01/01/2000", strWebUserID)
+        objOrder.AddNew()
+        objOrder.CurrentRecord = objOrder.RecordCount - 1
+        objOrder.InvoiceNumber = "INV-77"
+        objOrder.ItemTypeID = 2
+        objOrder.ItemTotal = 145D
+        Assert.That(objOrder.Save(strWebUserID), [Is].True)
+
+        Dim objFound As New jalrador_Order
+        objFound.Get_By_UpdateDateTime(strBefore, strWebUserID)
+        objFound.CurrentRecord = 0
+        Assert.That({objFound.RecordCount.ToString(), objFound.InvoiceNumber, objFound.ItemTotal.ToString()}, [Is].EqualTo({"1", "INV-77", "145"}))
+        objFound.Get_By_EmptyEditSequence(strBefore, strWebUserID)
+        Assert.That(objFound.RecordCount, [Is].EqualTo(1))
+
+        Assert.That(objFound.ResetEditSequence(strBefore, strWebUserID), [Is].True)
+        objFound.Get_By_EmptyEditSequence(strBefore, strWebUserID)
+        Assert.That(objFound.RecordCount, [Is].EqualTo(0))
+        objFound.Get_Order_Item_Types(strWebUserID)
+        objFound.CurrentRecord = 1
+        Assert.That({objFound.ItemTypeID.ToString(), objFound.Description}, [Is].EqualTo({"2", "Rental"}))
+    End Sub
+
 End Class
