@@ -403,14 +403,12 @@ Public Class Session
         End Using
 
         Dim strRowIDs As String = ""
-        Dim strWhere As String = ""
-        If strAction = "Insert" Then
+        If colTriggers.Count > 0 AndAlso strAction = "Insert" Then
             strRowIDs = "rowid > " & Convert.ToInt64(Query("SELECT IFNULL(MAX(rowid), 0) FROM [" & strTable & "]", colScope).Rows(0)(0))
-        Else
+        ElseIf colTriggers.Count > 0 Then
             Dim objWhere As WhereClause = If(TypeOf objSpec Is UpdateSpecification, CType(objSpec, UpdateSpecification).WhereClause, CType(objSpec, DeleteSpecification).WhereClause)
-            If objWhere IsNot Nothing Then strWhere = Text(objWhere, colScope)
-            strRowIDs = "rowid IN (" & String.Join(",", Query("SELECT rowid FROM [" & strTable & "] " & strWhere, colScope).Rows.Select(Function(r) r(0).ToString())) & ")"
-            If colTriggers.Count > 0 Then Engine.Run(Db, "DROP TABLE IF EXISTS temp.deleted; CREATE TEMP TABLE deleted AS SELECT * FROM main.[" & strTable & "] WHERE " & strRowIDs)
+            strRowIDs = "rowid IN (" & String.Join(",", Query("SELECT rowid FROM [" & strTable & "] " & If(objWhere Is Nothing, "", Text(objWhere, colScope)), colScope).Rows.Select(Function(r) r(0).ToString())) & ")"
+            Engine.Run(Db, "DROP TABLE IF EXISTS temp.deleted; CREATE TEMP TABLE deleted AS SELECT * FROM main.[" & strTable & "] WHERE " & strRowIDs)
         End If
 
         m_intRowCount = Query(Text(objChange, colScope), colScope, blnNonQuery:=True).Rows.Count

@@ -246,14 +246,13 @@ Public Class TokenReader
                 End Select
                 Return objVariable
             Case &H6A, &H6C
-                objReader.ReadBytes(3)
+                Dim bytScale As Byte = objReader.ReadBytes(3)(2)
                 Dim intLength As Integer = objReader.ReadByte()
                 Dim objVariable As New Variable With {.SqlType = "money"}
                 If intLength = 0 Then Return objVariable
-                Dim bytScale As Byte = objReader.BaseStream.Position
                 Dim blnPositive As Boolean = objReader.ReadByte() = 1
                 Dim bytMagnitude() As Byte = objReader.ReadBytes(intLength - 1).Concat({CByte(0)}).ToArray()
-                objVariable.Value = CDec(New Numerics.BigInteger(bytMagnitude)) * If(blnPositive, 1, -1)
+                objVariable.Value = CDec(New Numerics.BigInteger(bytMagnitude)) / CDec(Math.Pow(10, bytScale)) * If(blnPositive, 1, -1)
                 Return objVariable
             Case &HA7, &HAF, &HE7, &HEF, &HA5, &HAD
                 Dim intMax As Integer = objReader.ReadUInt16()
