@@ -83,6 +83,9 @@ Public Class EldelixTests
         objRead.Get_By_ID(CInt(strID), EldelixConnection)
         objRead.CurrentRecord = 0
         Assert.That({objRead.AircraftNumber, objRead.AircraftModel, CStr(objRead.HobbsTime)}, [Is].EqualTo({"N404ZL", "M20J", "12.5"}))
+        ' A plane ELDELIX does not have adds no row to those already held.
+        objRead.Get_By_ID(9999, EldelixConnection)
+        Assert.That(objRead.RecordCount, [Is].EqualTo(1))
         Assert.That(New dbo_Plane().Get_By_LocationID(2, EldelixConnection).Tables(0).Rows.Count, [Is].EqualTo(1))
     End Sub
 
