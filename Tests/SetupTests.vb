@@ -20,7 +20,8 @@ Public Class SetupTests
     <Test>
     Public Sub ZensaLioConnectSavesOnlyAGoodSignOn()
         ClearSettings()
-        Dim objSetup As frmSetup = Opened(Of frmSetup)(StartMain())
+        StartMain()
+        Dim objSetup As frmSetup = Opened(Of frmSetup)()
         Dim Connect = Function(strUser As String, strPassword As String) As String
                           Find(Of TextBox)(objSetup, "txtSignOn").Text = strUser
                           Find(Of TextBox)(objSetup, "txtPassword").Text = strPassword
@@ -40,7 +41,8 @@ Public Class SetupTests
     <Test>
     Public Sub SqlServerConnectListsDatabasesAndSaveSignOnKeepsTheConnection()
         ClearSettings()
-        Dim objSetup As frmSetup = Opened(Of frmSetup)(StartMain())
+        StartMain()
+        Dim objSetup As frmSetup = Opened(Of frmSetup)()
         Find(Of TextBox)(objSetup, "txtMachineName").Text = DataAccessTests.Server
         Find(Of TextBox)(objSetup, "txtELDELIXSignOn").Text = "sa"
         Find(Of TextBox)(objSetup, "txtELDELIXPassword").Text = "wrong"

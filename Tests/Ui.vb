@@ -58,7 +58,7 @@ Module Ui
     End Function
 
     ''' <summary>The open window of a type, as the program left it.</summary>
-    Friend Function Opened(Of T As Form)(Optional ByVal objMain As Form = Nothing) As T
+    Friend Function Opened(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T).Last()
     End Function
 

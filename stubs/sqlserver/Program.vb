@@ -3,7 +3,6 @@
 ' calls with OUTPUT parameters), running the T-SQL on SQLite through Engine.vb. On first start it
 ' runs eldelix-seed.sql, which creates the host's ELDELIX database.
 '   dotnet SqlServerStandIn.dll PORT DATAFOLDER LOGIN PASSWORD
-Imports System.Globalization
 Imports System.Threading
 
 Module Program
