@@ -85,6 +85,17 @@ Public Class RulesTests
         Assert.That(Eldelix("SELECT c.MailCity, p.RatingCommercial FROM Pilots p JOIN Customers c ON c.CustomerID = p.CustomerID WHERE p.PilotID = " & intPilotID).Rows(0).ItemArray, [Is].EqualTo(New Object() {"Eldelixville", 1S}))
     End Sub
 
+    <Test>
+    Public Sub AZensaLioOnlyPilotLeavesEldelixAsItIs()
+        Dim objSettings As dbo_AppSettings = Settings(True)
+        ' The other company holds only a pilot entered in ZensaLio: no ForeignKey, empty EditSequence.
+        objSettings.WebUserID = New jalrador_Web_User().Login("other", "other123")
+        objSettings.SaveState()
+        Dim strPilots As String = String.Join(";", Eldelix("SELECT * FROM Pilots").Select().Select(Function(r) String.Join("|", r.ItemArray)))
+        Assert.That(New dboSync().ImportCustomersFromZensaLioToELDELIXPartial(), [Is].True)
+        Assert.That(String.Join(";", Eldelix("SELECT * FROM Pilots").Select().Select(Function(r) String.Join("|", r.ItemArray))), [Is].EqualTo(strPilots))
+    End Sub
+
     Private Function ZensaLioEvents() As DataRow()
         Dim objData As New DataSet
         objData.ReadXml(Environment.GetEnvironmentVariable("ZENSALIO_DATA"))

@@ -336,7 +336,7 @@ Public Class dboSync
             End If
 
             'Save all of the changes to individual customers
-            If lngRecordCount > 0 Then
+            If objELDELIXCustomer.RecordCount > 0 Then
                 'If Save is successful delete all of the ZensaLio customers
                 'from the ZensaLio database
                 If objELDELIXCustomer.Save Then

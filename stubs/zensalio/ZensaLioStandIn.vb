@@ -16,6 +16,7 @@ Module ZensaLioStandIn
     Sub Main(ByVal args() As String)
         m_strDataFile = args(1)
         m_objData.ReadXml(If(File.Exists(m_strDataFile), m_strDataFile, Path.Combine(AppContext.BaseDirectory, "seed.xml")), XmlReadMode.ReadSchema)
+        m_objData.AcceptChanges()
         Dim objListener As New HttpListener
         objListener.Prefixes.Add("http://127.0.0.1:" & args(0) & "/")
         objListener.Start()
