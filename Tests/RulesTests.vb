@@ -91,9 +91,10 @@ Public Class RulesTests
         ' The other company holds only a pilot entered in ZensaLio: no ForeignKey, empty EditSequence.
         objSettings.WebUserID = New jalrador_Web_User().Login("other", "other123")
         objSettings.SaveState()
-        Dim strPilots As String = String.Join(";", Eldelix("SELECT * FROM Pilots").Select().Select(Function(r) String.Join("|", r.ItemArray)))
+        Dim EldelixPilots = Function() String.Join(";", Eldelix("SELECT * FROM Pilots").Select().Select(Function(r) String.Join("|", r.ItemArray)))
+        Dim strPilots As String = EldelixPilots()
         Assert.That(New dboSync().ImportCustomersFromZensaLioToELDELIXPartial(), [Is].True)
-        Assert.That(String.Join(";", Eldelix("SELECT * FROM Pilots").Select().Select(Function(r) String.Join("|", r.ItemArray))), [Is].EqualTo(strPilots))
+        Assert.That(EldelixPilots(), [Is].EqualTo(strPilots))
     End Sub
 
     Private Function ZensaLioEvents() As DataRow()
