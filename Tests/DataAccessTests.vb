@@ -27,6 +27,7 @@ Public Class DataAccessTests
                 "CREATE PROCEDURE spGetItems @MinPrice money AS SELECT ItemID, Name, Price, Added FROM Items WHERE Price >= @MinPrice ORDER BY ItemID",
                 "CREATE PROCEDURE spGetItemsXml @MinPrice money AS SELECT ItemID, Name FROM Items WHERE Price >= @MinPrice ORDER BY ItemID FOR XML RAW, XMLDATA",
                 "CREATE PROCEDURE spMarkItems AS UPDATE Items SET Name = 'Marked' WHERE Price < 0",
+                "CREATE PROCEDURE spAddFreeItem AS INSERT INTO Items (Name, Price) VALUES ('Free', 0)",
                 "CREATE PROCEDURE spFailItem AS RAISERROR('Items are closed', 16, 1)"}
                 Call New SqlCommand(strSql, objConnection).ExecuteNonQuery()
             Next
@@ -55,6 +56,34 @@ Public Class DataAccessTests
     <Test>
     Public Sub ExecuteSPRunsAProcedureWithoutParameters()
         Assert.That(New DataAccessNet(ConnectionString(Database)).ExecuteSP("spMarkItems").Count, [Is].EqualTo(0))
+    End Sub
+
+    ''' <summary>The transaction methods, as a class built on DataAccessNet calls them.</summary>
+    Private Class TransactionAccess
+        Inherits DataAccessNet
+
+        Public Sub New(ByVal objConnection As SqlConnection, ByVal objTransaction As SqlTransaction)
+            MyBase.New(objConnection, objTransaction, ConnectionString(Database))
+        End Sub
+
+        Public Sub Run(ByVal blnCommit As Boolean)
+            If mobjTransaction Is Nothing Then BeginTransaction()
+            ExecuteSP("spAddFreeItem")
+            If blnCommit Then CommitTransaction() Else AbortTransaction()
+        End Sub
+    End Class
+
+    <Test>
+    Public Sub ExecuteSPRunsInTheTransactionThatCommitsOrAbortsIt()
+        Dim FreeItems = Function() New DataAccessNet(ConnectionString(Database)).GetData("SELECT COUNT(*) FROM Items WHERE Name = 'Free'", False, True).Tables(0).Rows(0)(0)
+        Using objConnection As New SqlConnection(ConnectionString(Database))
+            objConnection.Open()
+            ' A transaction the caller passed in, at its default isolation level.
+            Call New TransactionAccess(objConnection, objConnection.BeginTransaction()).Run(False)
+            Assert.That(FreeItems(), [Is].EqualTo(0))
+            Call New TransactionAccess(objConnection, Nothing).Run(True)
+            Assert.That(FreeItems(), [Is].EqualTo(1))
+        End Using
     End Sub
 
     <Test>

@@ -60,11 +60,11 @@ Public Class EldelixTests
         Dim objPlane As New dbo_Plane
         objPlane.AddNew()
         objPlane.CurrentRecord = 0
-        objPlane.AircraftID = ""
         objPlane.AircraftNumber = "N404ZL"
         objPlane.AircraftMake = "Mooney"
         objPlane.AircraftTypeID = 1
         objPlane.RentalListPrice = 99
+        objPlane.RentalPrice1 = 120
         objPlane.EmptyWeight = 1700
         objPlane.LongMoment = 80
         objPlane.UseFulLoad = 900
@@ -82,7 +82,7 @@ Public Class EldelixTests
         Dim objRead As New dbo_Plane
         objRead.Get_By_ID(CInt(strID), EldelixConnection)
         objRead.CurrentRecord = 0
-        Assert.That({objRead.AircraftNumber, objRead.AircraftModel, CStr(objRead.HobbsTime)}, [Is].EqualTo({"N404ZL", "M20J", "12.5"}))
+        Assert.That({objRead.AircraftNumber, objRead.AircraftModel, CStr(objRead.HobbsTime), CStr(CDbl(objRead.RentalPrice1))}, [Is].EqualTo({"N404ZL", "M20J", "12.5", "120"}))
         ' A plane ELDELIX does not have adds no row to those already held.
         objRead.Get_By_ID(9999, EldelixConnection)
         Assert.That(objRead.RecordCount, [Is].EqualTo(1))
@@ -103,8 +103,19 @@ Public Class EldelixTests
         Assert.That(objReservation.Save(), [Is].True)
         Dim strReservation As String = objReservation.RsvResvID
         objReservation.Notes = "Checkride"
-        objReservation.Save()
+        ' A row with no pilot is passed over.
+        objReservation.AddNew()
+        objReservation.CurrentRecord = 1
+        objReservation.RsvResvID = 0
+        objReservation.ReservedObjectID = 2
+        Assert.That(objReservation.Save(), [Is].True)
         Assert.That(Eldelix("SELECT Notes FROM RsvResv WHERE RsvResvID = " & strReservation).Rows(0)(0), [Is].EqualTo("Checkride"))
+        Assert.That(objReservation.RsvResvID, [Is].EqualTo("0"))
+        ' State gives back the rows it was read from.
+        Dim objCopy As New dbo_RsvResv
+        objCopy.State = objReservation.State
+        objCopy.CurrentRecord = 0
+        Assert.That({objCopy.RecordCount.ToString(), objCopy.Notes}, [Is].EqualTo({"2", "Checkride"}))
 
         Dim objDispatch As New dbo_Disp
         objDispatch.AddNew()
@@ -119,6 +130,17 @@ Public Class EldelixTests
         objDispatch.Notes = "Fuel to tabs"
         objDispatch.Save()
         Assert.That(Eldelix("SELECT Notes, ReservationID FROM Disp WHERE DispID = " & strDispatch).Rows(0).ItemArray, [Is].EqualTo({"Fuel to tabs", CInt(strReservation)}))
+        Dim objDispCopy As New dbo_Disp
+        objDispCopy.State = objDispatch.State
+        objDispCopy.CurrentRecord = 0
+        Assert.That(objDispCopy.Notes, [Is].EqualTo("Fuel to tabs"))
+
+        ' An aircraft ID the INT column holds, past what a Short holds.
+        Eldelix("UPDATE Disp SET AircraftID = 40000 WHERE DispID = " & strDispatch)
+        Dim objRead As New dbo_Disp
+        objRead.Get_By_ID(CInt(strDispatch), EldelixConnection)
+        objRead.CurrentRecord = 0
+        Assert.That(objRead.AircraftID, [Is].EqualTo(40000))
     End Sub
 
     <Test>

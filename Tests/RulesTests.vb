@@ -58,7 +58,7 @@ Public Class RulesTests
         Assert.That(New dboSync().ImportCustomersFromELDELIXToZensaLioPartial(), [Is].True)
         Dim objRow As DataRow = ZensaLioPilot(intPilotID)
         ' ELDELIX's Private and Commercial flags make rating 3, dated from PilotCertDate.
-        Assert.That({objRow("City"), objRow("PilotRatingID"), objRow("LastName")}, [Is].EqualTo({"Eldelixville", 3, "Eldelix side in ZensaLio"}))
+        Assert.That({objRow("City"), objRow("PilotRatingID"), objRow("LastName")}, [Is].EqualTo({"Eldelixville", 3, "Eldelix side"}))
         ' The wrapper keeps these dates at a fixed 1:00 time of day.
         Assert.That({CDate(objRow("CommercialDate")).Date, CDate(objRow("LastMedicalDate")).Date}, [Is].EqualTo({#3/4/2010#, #5/1/2026#}))
         Assert.That(objRow("PrivateDate"), [Is].EqualTo(DBNull.Value))
@@ -67,13 +67,15 @@ Public Class RulesTests
         intPilotID = Pilots("ZensaLio side", "1")
         Assert.That(New dboSync().ImportCustomersFromELDELIXToZensaLioPartial(), [Is].True)
         objRow = ZensaLioPilot(intPilotID)
-        Assert.That({objRow("City"), objRow("PilotRatingID"), objRow("LastName"), objRow("LastMedicalDate")}, [Is].EqualTo({"Zensaville", 2, "ZensaLio side", "07/08/2026 1:00:00"}))
+        Assert.That({objRow("City"), objRow("PilotRatingID"), objRow("LastName"), objRow("LastMedicalDate")}, [Is].EqualTo({"Zensaville", 2, "ZensaLio side in ZensaLio", "07/08/2026 1:00:00"}))
     End Sub
 
     <Test>
     Public Sub ZensaLioChangesGoToEldelixOnlyWhenZensaLioControlsThem()
         Settings(True)
         Dim intPilotID As Integer = Pilots("Rated", "")
+        ' A ZensaLio pilot whose ELDELIX pilot is gone is passed over, and those before it still go.
+        Eldelix("DELETE FROM Pilots WHERE PilotID = " & Pilots("Gone", ""))
         Assert.That(New dboSync().ImportCustomersFromZensaLioToELDELIXPartial(), [Is].True)
         ' ZensaLio's rating 2 is Solo and Private, dated from PrivateDate.
         Dim objRow As DataRow = Eldelix("SELECT c.MailCity, p.RatingSolo, p.RatingPrivate, p.RatingCommercial, p.RatingATP, p.PilotCertDate, p.MedicalCertificateDate FROM Pilots p JOIN Customers c ON c.CustomerID = p.CustomerID WHERE p.PilotID = " & intPilotID).Rows(0)
@@ -129,6 +131,60 @@ Public Class RulesTests
         Assert.That(New dboSync().ImportScheduleFromZensaLioToTotalFBO(), [Is].True)
         Assert.That({1, 3}.Select(Function(d) EventAt(m_datToday.AddDays(d).AddMinutes(305))("ForeignKey2").ToString() <> ""), [Is].EqualTo({True, False}))
         Assert.That(New dbo_AppSettings().LastScheduleSyncTime, [Is].EqualTo(m_datToday.AddDays(1).ToString("MM/dd/yyyy") & " 23:59:00"))
+
+        ' A last sync late in an earlier year is before today, and both windows run from it to today.
+        objSettings = New dbo_AppSettings
+        objSettings.WebUserID = New jalrador_Web_User().Login("other", "other123")
+        objSettings.LastDispatchSyncTime = "12/31/" & (m_datToday.Year - 2)
+        objSettings.LastScheduleSyncTime = objSettings.LastDispatchSyncTime
+        objSettings.SaveState()
+        Assert.That(New dboSync().ImportDispatchFromZensaLioToTotalFBO(), [Is].True)
+        Assert.That(New dboSync().ImportScheduleFromZensaLioToTotalFBO(), [Is].True)
+        objSettings = New dbo_AppSettings
+        Assert.That({objSettings.LastDispatchSyncTime, objSettings.LastScheduleSyncTime}, [Is].All.EqualTo(m_datToday.ToString("MM/dd/yyyy") & " 23:59:00"))
+    End Sub
+
+    <Test>
+    Public Sub EventsDeletedOrWithoutTheirEldelixRecordGetTheirOwnDispatchAndReservation()
+        Dim objSettings As dbo_AppSettings = Settings(False)
+        objSettings.LastDispatchSyncTime = m_datToday.ToString("MM/dd/yyyy")
+        objSettings.LastScheduleSyncTime = objSettings.LastDispatchSyncTime
+        objSettings.DispatchSyncDays = 2
+        objSettings.ScheduleSyncDays = 2
+        objSettings.SaveState()
+        Dim strDay As String = m_datToday.AddDays(1).ToString("MM/dd/yyyy")
+        ZensaLioTests.AddEvents(m_strWebUserID, strDay, {New Object() {1, 101, 103, "04:10:00", "04:20:00", 0}, New Object() {1, 101, 103, "04:20:00", "04:30:00", 0}, New Object() {1, 101, 103, "04:30:00", "04:40:00", 0}})
+        ' The second event is deleted before it reached ELDELIX; the third names a dispatch and a
+        ' reservation that ELDELIX no longer has.
+        Dim objSchedule As New jalrador_Schedule
+        objSchedule.Get_ForTotalFBOSchedule(strDay & " 04:05:00", strDay & " 04:35:00", m_strWebUserID)
+        For intRow As Integer = 0 To 2
+            objSchedule.CurrentRecord = intRow
+            objSchedule.Notes = "Event " & intRow
+        Next
+        objSchedule.CurrentRecord = 1
+        objSchedule.Deleted = 1
+        objSchedule.CurrentRecord = 2
+        objSchedule.ForeignKey = "99999"
+        objSchedule.ForeignKey2 = "99999"
+        objSchedule.SaveForTotalFBO(m_strWebUserID)
+
+        Assert.That(New dboSync().ImportDispatchFromZensaLioToTotalFBO(), [Is].True)
+        Assert.That(New dboSync().ImportScheduleFromZensaLioToTotalFBO(), [Is].True)
+        For Each intRow As Integer In {0, 2}
+            Dim objEvent As DataRow = EventAt(CDate(strDay).AddMinutes(250 + intRow * 10))
+            Assert.That(Eldelix("SELECT Notes FROM Disp WHERE DispID = " & objEvent("ForeignKey").ToString()).Rows(0)(0), [Is].EqualTo("Event " & intRow))
+            Assert.That(Eldelix("SELECT Notes FROM RsvResv WHERE RsvResvID = " & objEvent("ForeignKey2").ToString()).Rows(0)(0), [Is].EqualTo("Event " & intRow))
+        Next
+        Assert.That(Eldelix("SELECT COUNT(*) FROM RsvResv WHERE Notes = 'Event 1'").Rows(0)(0), [Is].EqualTo(0))
+    End Sub
+
+    <Test>
+    Public Sub AnExpiredSignOnReachesTheCallerOfTheScheduleStep()
+        Dim objSettings As dbo_AppSettings = Settings(False)
+        objSettings.WebUserID = "expired"
+        objSettings.SaveState()
+        Assert.That(Assert.Catch(Sub() Call New dboSync().ImportScheduleFromTotalFBOToZensaLio()).Message, Does.Contain("not signed on"))
     End Sub
 
     <Test>

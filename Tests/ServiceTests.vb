@@ -66,16 +66,29 @@ Public Class ServiceTests
     End Sub
 
     <Test>
-    Public Sub AFailingSignOnGoesToTheEventLog()
+    Public Sub AFailingSignOnOrStepGoesToTheEventLogAndSignsOff()
         Dim objSettings As dbo_AppSettings = Settings("12:00 am", If(Now.Hour = 23, "11:59 pm", Now.AddHours(1).ToString("h:00 tt")))
         objSettings.Password = "wrong"
         objSettings.SaveState()
-        Dim Logged = Function() If(Not EventLog.Exists("Application"), 0, New EventLog("Application").Entries.Cast(Of EventLogEntry).Count(Function(e) e.Source = "ZensaLioSync" AndAlso e.Message.Contains("not signed on")))
+        Dim strMessage As String = "not signed on"
+        Dim Logged = Function() If(Not EventLog.Exists("Application"), 0, New EventLog("Application").Entries.Cast(Of EventLogEntry).Count(Function(e) e.Source = "ZensaLioSync" AndAlso e.Message.Contains(strMessage)))
         Dim intLogged As Integer = Logged()
 
         Tick(Function() Logged() > intLogged)
 
         Assert.That(Logged(), [Is].EqualTo(intLogged + 1))
+
+        ' Signed on, a step that throws still signs off.
+        objSettings.Password = "demo123"
+        objSettings.ELDELIXConnectionString = DataAccessTests.ConnectionString("NoSuchDatabase")
+        objSettings.SaveState()
+        strMessage = "NoSuchDatabase"
+        intLogged = Logged()
+
+        Tick(Function() Logged() > intLogged)
+
+        Assert.That(Logged(), [Is].EqualTo(intLogged + 1))
+        Assert.Throws(Of Web.Services.Protocols.SoapException)(Sub() Call New jalrador_Pilot().Get_By_EmptyEditSequence(New dbo_AppSettings().WebUserID))
     End Sub
 
     <Test>

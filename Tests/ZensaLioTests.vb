@@ -108,6 +108,7 @@ Public Class ZensaLioTests
         Assert.That(objSchedule.RecordCount, [Is].EqualTo(2))
         objSchedule.CurrentRecord = 0
         Assert.That(objSchedule.InstructorID, [Is].EqualTo("3"))
+        Assert.That({CDate(objSchedule.StartDate), CDate(objSchedule.StartTime), CDate(objSchedule.EndDate), CDate(objSchedule.EndTime)}, [Is].EqualTo({#3/5/2031#, #9:00:00 AM#, #3/5/2031#, #11:00:00 AM#}))
         objSchedule.CurrentRecord = 1
         Assert.That(objSchedule.InstructorID, [Is].EqualTo("0"))
     End Sub
@@ -138,7 +139,32 @@ Public Class ZensaLioTests
         objPlane.Get_By_ForeignKey("1", strWebUserID)
         objPlane.CurrentRecord = 0
         Assert.That(objPlane.TailNumber, [Is].EqualTo("N101ZL"))
+        objPlane.ModelYear = "1978"
+        objPlane.SaveList(strWebUserID)
+        objPlane.Get_By_ForeignKey("1", strWebUserID)
+        Assert.That(objPlane.ModelYear, [Is].EqualTo("1978"))
         Assert.That(New jalrador_Schedule().Get_By_ID(1, strWebUserID).Tables(0).Rows(0)("Notes"), [Is].EqualTo("Pattern work"))
+    End Sub
+
+    <Test>
+    Public Sub ParserReadsAndWritesTheRowsOfANamedDataset()
+        Dim strXML As String = "<xml><s:Schema id='RowsetSchema'></s:Schema><rs id='9'><z:row id='1' name='A &amp;apos; B'/><z:row id='2'/><z:row id='3' name='C'/></rs>" &
+                               "<other><z:row id='7'/></other><more><z:row id='8'/></more></xml>"
+        Dim strName As String = "other"
+
+        Assert.That(modParser.GetDataSetChild(strXML, strName), [Is].EqualTo("<other><z:row id='7'/></other>"))
+        Assert.Catch(Sub() modParser.GetDatarowFieldByDSname(strXML, strName, "id", 2))
+        Assert.That({modParser.GetDatarowFieldByDSname(strXML, "rs", "id", 1), modParser.GetDatarowFieldByDSname(strXML, "rs", "name", 2)}, [Is].EqualTo({"1", ""}))
+        Assert.That({modParser.GetDatarowField(strXML, "name", 1), modParser.GetDatarowFieldByDSname(strXML, "rs", "name", 1)}, [Is].EqualTo({"A &apos; B", "A &apos; B"}))
+
+        Dim strChanged As String = strXML
+        modParser.SetDatarowField(strChanged, "id", "5", 1)
+        Assert.That({modParser.GetDatarowField(strChanged, "id", 1), modParser.GetDatasetAttribute(strChanged, "rs", "id")}, [Is].EqualTo({"5", "9"}))
+        strChanged = strXML
+        modParser.AppendRowLevelChild(strChanged, "rs", "<c id='x'/>", 2)
+        Assert.That(strChanged, Does.Contain("<z:row id='2'><c id='x'/></z:row><z:row id='3'"))
+        strChanged = strXML
+        Assert.That(modParser.RemoveSchema(strChanged), Does.StartWith("<rs id='9'>").And.EndWith("<more><z:row id='8'/></more>"))
     End Sub
 
     <Test>

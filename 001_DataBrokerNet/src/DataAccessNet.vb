@@ -1,8 +1,9 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' GetData and ExecuteSP each open their own connection from the connection string. The transaction
-''' methods work only on the connection passed in.
+''' GetData and ExecuteSP each open their own connection from the connection string, except that the
+''' name-only ExecuteSP runs on the connection of the current transaction when there is one. The
+''' transaction methods work only on the connection passed in.
 ''' </summary>
 Public Class DataAccessNet
     ''' <summary>create DataAccess-oriented object which holds established connection for the connection object </summary>
@@ -47,12 +48,10 @@ Public Class DataAccessNet
     ''' <summary>abort current transaction</summary>
     Protected Sub AbortTransaction()
         Try
-            ' Only a ReadUncommitted transaction is rolled back, which is the level
-            ' BeginTransaction always uses; a transaction of any other level is left open. With no
-            ' transaction set, reading IsolationLevel raises NullReferenceException.
-            If mobjTransaction.IsolationLevel = IsolationLevel.ReadUncommitted Then
-                mobjTransaction.Rollback()
-            End If
+            ' The transaction is rolled back whatever its isolation level, whether BeginTransaction
+            ' started it or the caller passed it in. With no transaction set, this raises
+            ' NullReferenceException.
+            mobjTransaction.Rollback()
         Catch ex As Exception
             Throw ex
         End Try
@@ -240,13 +239,15 @@ Public Class DataAccessNet
         Return lobjCommand.Parameters
     End Function
 
-    ''' <summary>execute stored procedure on a new connection built from the connection string, using the current transaction</summary>
+    ''' <summary>execute stored procedure in the current transaction, on its connection, or else on a new connection built from the connection string</summary>
     ''' <param name="pstrStoredProcedure">sp name</param>
     ''' <returns>sql parameter collection with output parameters set</returns>
     Public Function ExecuteSP(ByVal pstrStoredProcedure As String) As System.Data.SqlClient.SqlParameterCollection
 
         Dim lobjCommand As New SqlCommand
-        Dim lobjConnection As New SqlConnection(mstrConnectionString)
+        ' A command can join a transaction only on the transaction's own connection, which stays open
+        ' for the caller afterwards.
+        Dim lobjConnection As SqlConnection = If(mobjTransaction Is Nothing, New SqlConnection(mstrConnectionString), mobjTransaction.Connection)
 
 
         Try
@@ -268,7 +269,7 @@ Public Class DataAccessNet
             ex.Source = ex.Source & "DataAccessNet.ExecuteSP"
             Throw ex
         Finally
-            If lobjConnection.State = ConnectionState.Open Then
+            If mobjTransaction Is Nothing AndAlso lobjConnection.State = ConnectionState.Open Then
                 lobjConnection.Close()
             End If
 

@@ -49,7 +49,7 @@ Public Class jalrador_Account
 
 	Public Property TransTypeID() As Long
 		Get
-			TransTypeID = NullCheckString("TransTypeID")
+			TransTypeID = NullCheckNumber("TransTypeID")
 		End Get
 		Set(ByVal Value As Long)
 			mobjTable.Rows(mlngCurrentRecord).Item("TransTypeID") = Value
@@ -67,7 +67,7 @@ Public Class jalrador_Account
 
 	Public Property PaymentTypeID() As Long
 		Get
-			PaymentTypeID = NullCheckString("PaymentTypeID")
+			PaymentTypeID = NullCheckNumber("PaymentTypeID")
 		End Get
 		Set(ByVal Value As Long)
 			mobjTable.Rows(mlngCurrentRecord).Item("PaymentTypeID") = Value

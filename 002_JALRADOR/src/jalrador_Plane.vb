@@ -607,7 +607,7 @@ Public Class jalrador_Plane
 
     Public Property ModelYear() As String
         Get
-            Return NullCheckString("Year")
+            Return NullCheckString("ModelYear")
         End Get
         Set(ByVal Value As String)
             mobjTable.Rows(mlngCurrentRecord)("ModelYear") = Value

@@ -106,13 +106,13 @@ Public Class jalrador_Schedule
     Public ReadOnly Property StartDate() As String
         Get
 
-            Return NullCheckString("StartDateTime")
+            Return DateValue(NullCheckString("StartDateTime"))
         End Get
     End Property
     Public ReadOnly Property StartTime() As String
         Get
 
-            Return NullCheckString("StartDateTime")
+            Return TimeValue(NullCheckString("StartDateTime"))
         End Get
     End Property
 
@@ -130,14 +130,14 @@ Public Class jalrador_Schedule
     Public ReadOnly Property EndDate() As String
         Get
 
-            Return NullCheckString("EndDateTime")
+            Return DateValue(NullCheckString("EndDateTime"))
         End Get
 
     End Property
     Public ReadOnly Property EndTime() As String
         Get
 
-            Return NullCheckString("EndDateTime")
+            Return TimeValue(NullCheckString("EndDateTime"))
         End Get
 
     End Property
@@ -559,6 +559,7 @@ Public Class jalrador_Schedule
         Dim intRow1 As Short
         Dim intRow2 As Short
         Dim intRowCount As Integer
+        Dim blnRtn As Boolean = True
 
         Try
             intRow1 = 0
@@ -595,13 +596,13 @@ Public Class jalrador_Schedule
                 Loop
 
                 '> save changes
-                objJALRADOR_Schedule.SaveForTotalFBO(objDS, strWebUserID)
+                If Not objJALRADOR_Schedule.SaveForTotalFBO(objDS, strWebUserID) Then blnRtn = False
 
             Loop
 
-            ' Reaching here means no batch threw. If a later batch fails, batches already sent
-            ' stay sent.
-            Return True
+            ' False when any batch failed. If a later batch fails, batches already sent stay
+            ' sent.
+            Return blnRtn
 
 
         Catch ex As Exception
@@ -653,12 +654,12 @@ Public Class jalrador_Schedule
                 Loop
 
                 '> save changes
-                blnRtn = objJALRADOR_Schedule.SaveSetConfirmedForTotalFBO(objDS2, strWebUserID)
+                If Not objJALRADOR_Schedule.SaveSetConfirmedForTotalFBO(objDS2, strWebUserID) Then blnRtn = False
 
             Loop
 
-            ' Each batch overwrites blnRtn, so this is the last batch's result only. An empty set
-            ' returns True.
+            ' False when any batch failed, though every batch is still sent. An empty set returns
+            ' True.
             Return blnRtn
 
         Catch ex As Exception

@@ -79,12 +79,12 @@ ErrorHandler:
 		strPatch = Mid(strXML, lngStartPos, lngEndPos - lngStartPos)
         If InStr(1, strPatch, "&gt;") > 0 Then strPatch = Replace(strPatch, "&gt;", ">")
         If InStr(1, strPatch, "&lt;") > 0 Then strPatch = Replace(strPatch, "&lt;", "<")
-        ' "&amp;" is decoded after "&gt;" and "&lt;", so a stored "&amp;lt;" comes back as "&lt;"
-        ' rather than "<".
-        If InStr(1, strPatch, "&amp;") > 0 Then strPatch = Replace(strPatch, "&amp;", "&")
         If InStr(1, strPatch, "&apos;") > 0 Then strPatch = Replace(strPatch, "&apos;", "'")
         If InStr(1, strPatch, "&#x27;") > 0 Then strPatch = Replace(strPatch, "&#x27;", "'")
         If InStr(1, strPatch, "&#x26;") > 0 Then strPatch = Replace(strPatch, "&#x26;", "&")
+        ' "&amp;" is decoded last, so a stored "&amp;lt;" or "&amp;apos;" comes back as "&lt;" or
+        ' "&apos;" rather than "<" or "'".
+        If InStr(1, strPatch, "&amp;") > 0 Then strPatch = Replace(strPatch, "&amp;", "&")
         GetDatarowField = strPatch
 
 		Exit Function
@@ -150,7 +150,7 @@ ErrorHandler:
 		If lngStartPos = 0 Then Exit Function
 		lngEndPos = InStr(lngStartPos, strXML, "</" & strDatasetName & ">")
 		' Empty input returns "". An unknown dataset returns Nothing.
-		GetDataSetChild = Mid(strXML, lngStartPos, lngEndPos + Len(strDatasetName) + 3)
+		GetDataSetChild = Mid(strXML, lngStartPos, lngEndPos - lngStartPos + Len(strDatasetName) + 3)
 		Exit Function
 ErrorHandler: 
 		Err.Raise(Err.Number, "modParser.GetDataSetChild", Err.Description)
@@ -166,7 +166,7 @@ ErrorHandler:
 		If lngEndPos = 0 Then RemoveSchema = strXML : Exit Function
 		' 11 is the length of "</s:Schema>"; the last six characters of the text are also dropped.
 		' Because strXML is ByRef, the caller's string is changed too.
-		strXML = Mid(strXML, lngEndPos + 11, Len(strXML) - (lngEndPos + 11) - 6)
+		strXML = Mid(strXML, lngEndPos + 11, Len(strXML) - (lngEndPos + 11) + 1 - 6)
 
         ' Removes line breaks and tabs.
         strXML = Replace(strXML, vbNewLine, "")
@@ -232,7 +232,7 @@ ErrorHandler:
 			Err.Raise(1000, "modParser.GetDatarowFieldByDSname", "End of file has been reached.")
 		End If
 		lngDatasetEndPos = InStr(1, strXML, "</" & strDatasetName & ">")
-		strTempXML = Mid(strXML, lngDatasetStartPos, lngDatasetEndPos + Len(strDatasetName) + 3)
+		strTempXML = Mid(strXML, lngDatasetStartPos, lngDatasetEndPos - lngDatasetStartPos + Len(strDatasetName) + 3)
 
 		'Get Nth record (Current Record) and find the field name and field value
 		If lngCurrentRecord > 1 Then
@@ -244,9 +244,11 @@ ErrorHandler:
 				Err.Raise(1000, "modParser.GetDatarowFieldByDSname", "End of file has been reached.")
 			End If
 		Else
-			lngStartPos = 1
+			lngStartPos = InStr(1, strTempXML, "<z:row")
 		End If
+		' Only this row's own attributes count, up to its ">".
 		lngAttributePos = InStr(lngStartPos, strTempXML, " " & strField & "=")
+		If lngAttributePos > InStr(lngStartPos, strTempXML, ">") Then lngAttributePos = 0
 		If lngAttributePos = 0 Then
 			GetDatarowFieldByDSname = ""
 			Exit Function
@@ -256,8 +258,8 @@ ErrorHandler:
 		strPatch = Mid(strTempXML, lngStartPos, lngEndPos - lngStartPos)
 		strPatch = Replace(strPatch, "&gt;", ">")
 		strPatch = Replace(strPatch, "&lt;", "<")
-		strPatch = Replace(strPatch, "&amp;", "&")
 		strPatch = Replace(strPatch, "&apos;", "'")
+		strPatch = Replace(strPatch, "&amp;", "&")
 		GetDatarowFieldByDSname = strPatch
 		Exit Function
 ErrorHandler: 
@@ -368,14 +370,14 @@ ErrorHandler:
                 Err.Raise(1000, "modParser.SetDatarowField", "End of file has been reached.")
             End If
         Else
-            lngStartPos = 1
+            lngStartPos = InStr(1, strXML, "<z:row")
         End If
 		strPatch = Replace(strPatch, "&", "&amp;")
 		strPatch = Replace(strPatch, ">", "&gt;")
 		strPatch = Replace(strPatch, "<", "&lt;")
 		strPatch = Replace(strPatch, "'", "&apos;")
 		' The row's end is its first "/>", so rows must be self-closing. For record 1 the search
-		' starts at position 1 of the whole string.
+		' starts at the first row.
 		lngCurrentRecordEndPos = InStr(lngStartPos, strXML, "/>")
 		lngAttributePos = InStr(lngStartPos, strXML, " " & strField & "=")
 		If lngAttributePos > lngCurrentRecordEndPos Then lngAttributePos = 0
@@ -432,6 +434,9 @@ ErrorHandler:
 	Public Sub AppendRowLevelChild(ByRef strParentXML As String, ByRef strParentDatasetName As String, ByRef strChildXML As String, Optional ByVal lngCurrentRecord As Integer = 1)
 		On Error GoTo ErrorHandler
 		Dim lngParentEndTagPos As Integer
+		Dim lngRowPos As Integer
+		Dim lngRowEndPos As Integer
+		Dim i As Integer
 		Dim p1 As String
 		Dim p2 As String
         Dim p3 As String
@@ -452,8 +457,17 @@ ErrorHandler:
 			Err.Raise(1000, "modParser.GetDatarowField", "An invalid data set name has been passed.")
 			Exit Sub
 		End If
-		p1 = Mid(strParentXML, 1, lngParentEndTagPos - 1)
-		p2 = Mid(strParentXML, lngParentEndTagPos)
+		' The child goes inside row lngCurrentRecord, which opens from "<z:row .../>" to
+		' "<z:row ...>child</z:row>".
+		For i = 1 To lngCurrentRecord
+			lngRowPos = InStr(lngRowPos + 1, strParentXML, "<z:row")
+		Next
+		If lngRowPos = 0 Then
+			Err.Raise(1000, "modParser.AppendRowLevelChild", "End of file has been reached.")
+		End If
+		lngRowEndPos = InStr(lngRowPos, strParentXML, "/>")
+		p1 = Mid(strParentXML, 1, lngRowEndPos - 1) & ">"
+		p2 = "</z:row>" & Mid(strParentXML, lngRowEndPos + 2)
         p3 = p1 & strChildXML & p2
 
 		strParentXML = p3

@@ -20,7 +20,7 @@ GO
 CREATE OR ALTER VIEW vwZensaLioPlane AS
     SELECT CAST(a.AircraftID AS varchar(10)) AS AircraftID, a.AircraftNumber, a.AircraftTypeID, t.AircraftType,
            a.AircraftMake, a.AircraftModel, a.LocationID, a.RentalAircraft, a.RentalListPrice, a.RentalListPrice1,
-           a.RentalPrice1, a.EmptyWeight, a.LongMoment, a.UsefulLoad, a.HobbsTime, a.Tach1, a.Tach2,
+           a.EmptyWeight, a.LongMoment, a.UsefulLoad, a.HobbsTime, a.Tach1, a.Tach2,
            a.Hour100InspectHobbs, a.LastAnnualDate, a.TransponderDate, a.PitotStaticDate, a.ELTBatteryDate
     FROM Aircraft a LEFT JOIN AircraftTypes t ON t.AircraftTypeID = a.AircraftTypeID
 GO

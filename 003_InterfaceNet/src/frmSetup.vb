@@ -348,6 +348,7 @@ Public Class frmSetup
                 ' step that was running.
                 objStrmReader = New StreamReader(Application.StartupPath & "/Tables.sql")
                 strScript = objStrmReader.ReadToEnd()
+                objStrmReader.Close()
 
                 m_objSQLServer.Databases(g_objAppSettings.ELDELIXDatabase).ExecuteNonQuery(strScript)
 
@@ -355,15 +356,16 @@ Public Class frmSetup
 
                 objStrmReader = New StreamReader(Application.StartupPath & "/Triggers.sql")
                 strScript = objStrmReader.ReadToEnd()
+                objStrmReader.Close()
                 m_objSQLServer.Databases(g_objAppSettings.ELDELIXDatabase).ExecuteNonQuery(strScript)
 
                 lblMessage3.Text = "Executing Stored Proc Script "
 
                 objStrmReader = New StreamReader(Application.StartupPath & "/StoredProcs.sql")
                 strScript = objStrmReader.ReadToEnd()
+                objStrmReader.Close()
                 m_objSQLServer.Databases(g_objAppSettings.ELDELIXDatabase).ExecuteNonQuery(strScript)
 
-                objStrmReader.Close()
 
                 lblMessage3.Text = "Successfully Executed SQL Scripts"
             End If

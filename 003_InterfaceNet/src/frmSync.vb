@@ -26,6 +26,8 @@ Public Class frmSync
         Dim blnNoErrors As Boolean
 
         blnNoErrors = False
+        ' Off while the steps run, so a click let through by DoEvents starts no second sync.
+        cmdExecuteFullSync.Enabled = False
         Try
             Cursor.Current = Cursors.WaitCursor
             Dim blnSuccessFull As Boolean = False
@@ -250,8 +252,11 @@ Public Class frmSync
         Catch ex As Exception
             ' Appends this method's location to Source before the exception goes to HandleError.
             ex.Source = ex.Source & " :frmSetup.cmdExecuteFullSync"
+            objStatus.Close()
             HandleError(ex)
             MsgBox("The following error has occured:" & ex.Message, MsgBoxStyle.Critical, "ELDELIX Connect")
+        Finally
+            cmdExecuteFullSync.Enabled = True
         End Try
     End Sub
 

@@ -24,6 +24,7 @@ Public Class ZensaLioSync
     Private m_intSyncInterval As Integer
     Private m_strSyncStartTime As String
     Private m_strSyncEndTime As String
+    Private ReadOnly m_objTickLock As New Object
 
 #Region " Component Designer generated code "
 
@@ -98,16 +99,18 @@ Public Class ZensaLioSync
     ''' <summary>
     ''' Settings are reread on every tick, so changes take effect without a restart. The first tick
     ''' comes 3 seconds after construction, and after that the interval comes from SyncInterval.
-    ''' Elapsed runs on a thread-pool thread with AutoReset left on, so a run longer than the
-    ''' interval can overlap the next one and share these fields.
+    ''' Elapsed runs on a thread-pool thread with AutoReset left on, so a tick that comes while the
+    ''' last run still goes on is skipped rather than run beside it.
     ''' </summary>
     Private Sub tmrInterval_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmrInterval.Elapsed
         Dim blnSucceeded As Boolean
+        Dim blnSignedOn As Boolean
         Dim objEventLog As New EventLog("Application")
         Dim m_objWebUser As New JALRADOR.jalrador_Web_User
         Dim m_strScheduleEndDate As String
         Dim m_strScheduleStartDate As String
 
+        If Not Threading.Monitor.TryEnter(m_objTickLock) Then Exit Sub
         Try
 
             m_objAppSettings = New IxreNix.dbo_AppSettings
@@ -134,10 +137,11 @@ Public Class ZensaLioSync
                 ' Login runs on every tick inside the window, and the new WebUserID is saved
                 ' before any sync step.
                 m_objAppSettings.WebUserID = m_objWebUser.Login(m_objAppSettings.SignOn, m_objAppSettings.Password)
+                blnSignedOn = m_objAppSettings.WebUserID <> ""
                 m_objAppSettings.SaveState()
 
                 m_objELDELIX = New IxreNix.dboSync
-                blnSucceeded = True
+                blnSucceeded = False
 
 
                 If m_blnSyncPilots Then
@@ -220,15 +224,6 @@ Public Class ZensaLioSync
                         blnSucceeded = False
                     End If
                 End If
-
-
-                ' Logoff runs only when every enabled step succeeded.
-                If blnSucceeded = True Then
-                    'Log off the current web user
-                    m_objWebUser.Logoff(m_objAppSettings.WebUserID)
-                End If
-
-                m_objWebUser = Nothing
             End If
 
         Catch ex As Exception
@@ -236,6 +231,17 @@ Public Class ZensaLioSync
             ' timer keeps running for the next one.
             ex.Source = ex.Source & " :SyncService.tmrInterval_Elapsed"
             WriteToEventLog(ex)
+        Finally
+            ' The web user signed on by this tick is logged off whether the steps succeeded, failed
+            ' or threw, before the next tick may run.
+            Try
+                If blnSignedOn Then m_objWebUser.Logoff(m_objAppSettings.WebUserID)
+            Catch ex As Exception
+                ex.Source = ex.Source & " :SyncService.tmrInterval_Elapsed"
+                WriteToEventLog(ex)
+            Finally
+                Threading.Monitor.Exit(m_objTickLock)
+            End Try
         End Try
     End Sub
 End Class

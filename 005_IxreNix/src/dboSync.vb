@@ -29,7 +29,7 @@ Public Class dboSync
         Dim lngRecordCount As Integer
         Dim strLastName As String
         Dim strFirstName As String
-        Dim blnSavedList As Boolean
+        Dim blnSavedList As Boolean = True
         Dim blnAddCustomer As Boolean
 
         Try
@@ -165,9 +165,8 @@ Public Class dboSync
                     End If
                 Next
 
-                'Save all of the new customers from TotalFBO
+                'Save all of the new customers from TotalFBO; one range that fails fails the import
                 If objSPCustomer.SaveListELDELIX(m_objAppSettings.WebUserID) Then
-                    blnSavedList = True
                 Else
                     blnSavedList = False
                 End If
@@ -244,7 +243,8 @@ Public Class dboSync
                         ' table and rethrows, so no customer in this run is saved.
                         objELDELIXCustomer.Get_By_ID(CInt(strForeignKey), m_objAppSettings.ELDELIXConnectionString)
 
-                        If objELDELIXCustomer.RecordCount > 0 Then
+                        ' A pilot no longer in ELDELIX adds no row, and the customer is passed over.
+                        If objELDELIXCustomer.RecordCount > lngELDELIXCustomerRecordCount Then
                             ' The last row is taken as the pilot just fetched. Every edit stays in
                             ' objELDELIXCustomer until the single Save after the loop.
                             objELDELIXCustomer.CurrentRecord = objELDELIXCustomer.RecordCount - 1
@@ -407,10 +407,9 @@ Public Class dboSync
                     If dtsSPCustomer.Tables(0).Rows.Count > 0 Then
                         blnAddCustomer = False
                         objSPCustomer.CurrentRecord = objSPCustomer.RecordCount - 1
-                        ' For an existing customer the name is copied only when
-                        ' SPControlsContactInfo is set. The other contact fields below follow the
-                        ' opposite rule.
-                        If m_objAppSettings.SPControlsContactInfo Then
+                        ' For an existing customer the name is copied only when ZensaLio does not
+                        ' control contact info, as for the other contact fields below.
+                        If Not m_objAppSettings.SPControlsContactInfo Then
                             objSPCustomer.LastName = strLastName
                             objSPCustomer.FirstName = strFirstName
                             objSPCustomer.MiddleInitial = objELDELIXCustomer.MiddleInitial
@@ -887,7 +886,7 @@ Public Class dboSync
             'Get the date from where to start the next sychronization period by comparing
             'the last sync date to the current date, if the last sync date is greater
             'than the current date use 00:00:10 time for success
-            If CDate(m_objAppSettings.LastDispatchSyncTime).ToString("MM/dd/yyyy") > Now.ToString("MM/dd/yyyy") Then
+            If CDate(m_objAppSettings.LastDispatchSyncTime).Date > Now.Date Then
                 strStartDate = Now.ToString("MM/dd/yyyy") & " 00:00:10"
             Else
                 strStartDate = CDate(m_objAppSettings.LastDispatchSyncTime).ToString("MM/dd/yyyy") & " 00:01:00"
@@ -908,9 +907,10 @@ Public Class dboSync
             Do While lngLoop < objSPSchedule.RecordCount
                 objSPSchedule.CurrentRecord = CInt(lngLoop)
 
-                If objSPSchedule.PilotID = "" Or objSPSchedule.PlaneID = "" Then
-                    ' lngLoop is not advanced here. After the save, rows whose RowState is Deleted
-                    ' are skipped when DispIDs are copied back.
+                If objSPSchedule.PilotID = "" Or objSPSchedule.PlaneID = "" Or (objSPSchedule.Deleted = 1 And objSPSchedule.ForeignKey = "") Then
+                    ' A deleted event that never had a dispatch has nothing to sync either. lngLoop
+                    ' is not advanced here. After the save, rows whose RowState is Deleted are
+                    ' skipped when DispIDs are copied back.
                     objSPSchedule.RemoveRow()
                 Else
                     'Add ZensaLio Events
@@ -939,11 +939,13 @@ Public Class dboSync
                             objELDELIXDispatch.DispID = 0
                         Else
                             objELDELIXDispatch.CurrentRecord = objELDELIXDispatch.RecordCount - 1
+                            ' A dispatch no longer in ELDELIX comes back as a row with DispID -1,
+                            ' which is added anew.
+                            If objELDELIXDispatch.DispID = -1 Then objELDELIXDispatch.DispID = 0
                         End If
                         With objSPSchedule
-                            ' CShort throws on a plane ID that is non-numeric or outside -32,768
-                            ' to 32,767.
-                            objELDELIXDispatch.AircraftID = CShort(.PlaneID)
+                            ' CInt throws on a plane ID that is non-numeric.
+                            objELDELIXDispatch.AircraftID = CInt(.PlaneID)
                             objELDELIXDispatch.PilotID = CInt(.PilotID)
                             ' The pilot is recorded as both pilot and customer of the dispatch.
                             objELDELIXDispatch.CustomerID = CInt(.PilotID)
@@ -1078,7 +1080,7 @@ Public Class dboSync
             'Get the date from where to start the next sychronization period by comparing
             'the last sync date to the current date, if the last sync date is greater
             'than the current date use the current date
-            If CDate(m_objAppSettings.LastScheduleSyncTime).ToString("MM/dd/yyyy") > Now.ToString("MM/dd/yyyy") Then
+            If CDate(m_objAppSettings.LastScheduleSyncTime).Date > Now.Date Then
                 strStartDate = Now.ToString("MM/dd/yyyy") & " 00:01:00"
             Else
                 strStartDate = CDate(m_objAppSettings.LastScheduleSyncTime).ToString("MM/dd/yyyy") & " 00:01:00"
@@ -1108,12 +1110,14 @@ Public Class dboSync
                     strForeignSchedKey = objSPReservation.ForeignKey2
                     If strForeignSchedKey <> "" Then
                         objELDELIXReservation.Delete(CLng(strForeignSchedKey), m_objAppSettings.ELDELIXConnectionString)
-                        ' A placeholder holding the old RsvResvID keeps the reservation list
-                        ' index-aligned with the schedule list for the key copy after the save.
-                        objELDELIXReservation.AddNew()
-                        objELDELIXReservation.CurrentRecord = objELDELIXReservation.RecordCount - 1
-                        objELDELIXReservation.RsvResvID = objSPReservation.ForeignKey2
                     End If
+                    ' A placeholder holding the old RsvResvID, or 0, keeps the reservation list
+                    ' index-aligned with the schedule list for the key copy after the save. With
+                    ' no reserved object, Save passes it over.
+                    objELDELIXReservation.AddNew()
+                    objELDELIXReservation.CurrentRecord = objELDELIXReservation.RecordCount - 1
+                    objELDELIXReservation.RsvResvID = Val(strForeignSchedKey)
+                    objELDELIXReservation.ReservedObjectID = 0
                 Else
                     'Add reservations to TotalFBO depending on schedule type
                     strForeignSchedKey = objSPReservation.ForeignKey2
@@ -1126,25 +1130,28 @@ Public Class dboSync
                         objELDELIXReservation.RsvResvID = 0
                     Else
                         objELDELIXReservation.CurrentRecord = objELDELIXReservation.RecordCount - 1
+                        ' A reservation no longer in ELDELIX comes back as a row with RsvResvID
+                        ' -1, which is added anew.
+                        If objELDELIXReservation.RsvResvID = -1 Then objELDELIXReservation.RsvResvID = 0
                     End If
-                End If
 
-                With objSPReservation
-                    objELDELIXReservation.PilotID = .PilotID
-                    objELDELIXReservation.StartDateTime = .StartDateTime
-                    objELDELIXReservation.EndDateTime = .EndDateTime
-                    objELDELIXReservation.Notes = .Notes
-                    objELDELIXReservation.RsvStatus = 1
-                    'Rather the reserve an aircraft reserve the instructor is scheduletypeID
-                    ' is equal to 1 or 3
-                    If .ScheduleTypeID = 1 Or .ScheduleTypeID = 3 Then
-                        objELDELIXReservation.ReservedObjectID = CShort(.PlaneID)
-                        objELDELIXReservation.ReservedObjectIsAircraft = 1
-                    Else
-                        objELDELIXReservation.ReservedObjectID = CShort(.InstructorID)
-                        objELDELIXReservation.ReservedObjectIsAircraft = 0
-                    End If
-                End With
+                    With objSPReservation
+                        objELDELIXReservation.PilotID = .PilotID
+                        objELDELIXReservation.StartDateTime = .StartDateTime
+                        objELDELIXReservation.EndDateTime = .EndDateTime
+                        objELDELIXReservation.Notes = .Notes
+                        objELDELIXReservation.RsvStatus = 1
+                        'Rather the reserve an aircraft reserve the instructor is scheduletypeID
+                        ' is equal to 1 or 3
+                        If .ScheduleTypeID = 1 Or .ScheduleTypeID = 3 Then
+                            objELDELIXReservation.ReservedObjectID = CInt(.PlaneID)
+                            objELDELIXReservation.ReservedObjectIsAircraft = 1
+                        Else
+                            objELDELIXReservation.ReservedObjectID = CInt(.InstructorID)
+                            objELDELIXReservation.ReservedObjectIsAircraft = 0
+                        End If
+                    End With
+                End If
             Next
 
             If lngSchedCount > 0 Then
@@ -1160,7 +1167,7 @@ Public Class dboSync
                     Next
 
                     'Save list is successfull clear TotalFBO migrated records
-                    blnSuccessFlag = objSPReservation.SaveForTotalFBO(m_objAppSettings.WebUserID)
+                    blnSuccessFlag = objSPReservation.SaveForTotalFBO(m_objAppSettings.WebUserID) And blnSuccessFlag
                 Else
                     'Save was unsucessful
                     blnSuccessFlag = False
@@ -1272,11 +1279,11 @@ Public Class dboSync
             blnSavedList = objSPSchedule.SaveForTotalFBO(m_objAppSettings.WebUserID)
 
             'Save list is successfull clear TotalFBO migrated records
-            Call objELDELIXReservation.DeleteZensaLioRsvResvLink(m_objAppSettings.ELDELIXConnectionString)
+            If blnSavedList Then Call objELDELIXReservation.DeleteZensaLioRsvResvLink(m_objAppSettings.ELDELIXConnectionString)
 
             ImportScheduleFromTotalFBOToZensaLio = blnSavedList
         Catch ex As Exception
-            objELDELIXReservation.DeleteZensaLioRsvResvLink(m_objAppSettings.ELDELIXConnectionString)
+            If objELDELIXReservation IsNot Nothing Then objELDELIXReservation.DeleteZensaLioRsvResvLink(m_objAppSettings.ELDELIXConnectionString)
             ex.Source = ex.Source & " :modSync.ImportScheduleFromTotalFBOToZensaLio"
             Throw ex
         End Try

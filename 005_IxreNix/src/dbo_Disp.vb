@@ -217,13 +217,13 @@ Public Class dbo_Disp
             cmdParams(0) = BuildParameter("@ReturnValue", SqlDbType.Int, 4, ParameterDirection.Output, Nothing, False)
             cmdParams(1) = BuildParameter("@DispID", SqlDbType.Int, 4, ParameterDirection.Input, lngDispID, False)
             conData = New DataAccessNet(strConnectionString)
-            ' This returns True whenever ExecuteSP does not throw, and @ReturnValue is not
-            ' examined. The matching row stays in m_objDS.
+            ' True only when the procedure reports success through @ReturnValue. The matching row
+            ' stays in m_objDS.
             conData.ExecuteSP("spDeleteDisp", cmdParams)
             'Dispose of object
             conData = Nothing
 
-            Delete = True
+            Delete = (cmdParams(0).Value = 0)
         Catch ex As Exception
             ex.Source = ex.Source & " :dboDisp.Delete"
             Throw ex
@@ -298,11 +298,11 @@ Public Class dbo_Disp
             m_objDS.Tables(0).Rows(m_lngCurrentRecord).Item("DispatchType") = Value
         End Set
     End Property
-    Public Property AircraftID() As Int16
+    Public Property AircraftID() As Int32
         Get
             AircraftID = m_objDS.Tables(0).Rows(m_lngCurrentRecord).Item("AircraftID")
         End Get
-        Set(ByVal Value As Int16)
+        Set(ByVal Value As Int32)
             m_objDS.Tables(0).Rows(m_lngCurrentRecord).Item("AircraftID") = Value
         End Set
     End Property
@@ -401,7 +401,7 @@ Public Class dbo_Disp
             State = m_objDS.GetXml
         End Get
         Set(ByVal Value As String)
-            m_objDS.ReadXml(Value)
+            m_objDS.ReadXml(New IO.StringReader(Value))
         End Set
     End Property
 End Class

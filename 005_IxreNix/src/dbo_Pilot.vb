@@ -210,6 +210,7 @@ Public Class dbo_Pilot
             objDA = New DataAccessNet(strConnectionString)
             ' Loads all pilots first, then makes one phone-number query per pilot.
             objPilotDS = objDA.GetData("spGetPilots", True, True)
+            m_objDS = objPilotDS
 
             lngTotalRecords = objPilotDS.Tables(0).Rows.Count
 
@@ -218,8 +219,7 @@ Public Class dbo_Pilot
                 objPhoneDS = objDA.GetData("spGetPilotPhoneNumbersByPilotID", objParam, True)
                 ' The three-argument CreateDataSet fills only row lngRecordIndex and returns
                 ' objPilotDS itself. After the loop, m_objDS is the pilot DataSet with every row
-                ' filled. With no pilots, the loop never runs and m_objDS keeps whatever it held
-                ' before.
+                ' filled. With no pilots, the loop never runs and m_objDS is the empty result.
                 m_objDS = CreateDataSet(objPilotDS, objPhoneDS, lngRecordIndex)
 
             Next
@@ -234,7 +234,8 @@ Public Class dbo_Pilot
 
     ''' <summary>
     ''' Loads one pilot and appends it to m_objDS, or makes it the first table. When no pilot is
-    ''' found, m_objDS is replaced with the empty result, and any rows loaded earlier are dropped.
+    ''' found, the rows loaded earlier stay, and with nothing loaded yet the empty result becomes
+    ''' the first table.
     ''' </summary>
     Public Function Get_By_ID(ByVal lngPilotLnkID As Integer, ByVal strConnectionString As String) As DataSet
 
@@ -274,7 +275,7 @@ Public Class dbo_Pilot
 
                     m_objDS.Tables(0).Rows.Add(objNewRow)
                 End If
-            Else
+            ElseIf m_objDS.Tables.Count = 0 Then
                 m_objDS = objPilotDS.Copy
             End If
 
@@ -323,8 +324,8 @@ Public Class dbo_Pilot
                     m_objDS = CreateDataSet(objPilotDS, objPhoneDS, lngRecordIndex)
                 Next
             Else
-                ' With no rows, m_objDS becomes the empty result, so RecordCount reads 0. Get_All,
-                ' by contrast, keeps the old data.
+                ' With no rows, m_objDS becomes the empty result, so RecordCount reads 0, as in
+                ' Get_All.
                 m_objDS = objPilotDS
             End If
 

@@ -41,7 +41,7 @@ Public Class dbo_Plane
 
         ' An empty AircraftID marks a row that is not yet in the database. The ID is then sent as
         ' an output so the insert procedure can hand back the new key.
-        Select Case CStr(m_objDS.Tables(0).Rows(m_lngCurrentRecord)("AircraftID"))
+        Select Case m_objDS.Tables(0).Rows(m_lngCurrentRecord)("AircraftID").ToString
             Case ""
                 params(1) = modCommon.BuildParameter("@AircraftID", SqlDbType.Int, 4, ParameterDirection.Output)
             Case Else
@@ -100,7 +100,7 @@ Public Class dbo_Plane
             For intRowCounter = 0 To m_objDS.Tables(0).Rows.Count - 1
                 m_lngCurrentRecord = intRowCounter
                 params = BuildParamArray()
-                objAircraftID = m_objDS.Tables(0).Rows(intRowCounter)("AircraftID")
+                objAircraftID = m_objDS.Tables(0).Rows(intRowCounter)("AircraftID").ToString
                 objDA = New DataAccessNet(m_objAppSettings.ELDELIXConnectionString)
                 If objAircraftID = "" Then
                     colParams = objDA.ExecuteSP("spInsertAirc", params)
@@ -433,11 +433,11 @@ Public Class dbo_Plane
 
     Public Property RentalPrice1() As Object
         Get
-            Return m_objDS.Tables(0).Rows(m_lngCurrentRecord)("RentalPrice1")
+            Return m_objDS.Tables(0).Rows(m_lngCurrentRecord)("RentalListPrice1")
         End Get
 
         Set(ByVal newValue As Object)
-            m_objDS.Tables(0).Rows(m_lngCurrentRecord)("RentalPrice1") = newValue
+            m_objDS.Tables(0).Rows(m_lngCurrentRecord)("RentalListPrice1") = newValue
         End Set
     End Property
 

@@ -99,7 +99,7 @@ Public Class dbo_RsvResv
                 ' has to follow the loop counter.
                 m_lngCurrentRecord = intCount
                 ' Rows with no reserved object or no pilot are skipped and not written.
-                If Me.ReservedObjectID = 0 Or Me.PilotID = 0 Then
+                If Me.ReservedObjectID = 0 Or Val(Me.PilotID) = 0 Then
                     Continue For
                 End If
 
@@ -239,7 +239,7 @@ Public Class dbo_RsvResv
             objDA.ExecuteSP("spDeleteRsvResv", arParams)
             objDA = Nothing
 
-            Return True
+            Return (arParams(0).Value = 0)
         Catch ex As Exception
             ex.Source = ex.Source & " :dboRsvResv.Delete"
             Throw ex
@@ -295,11 +295,11 @@ Public Class dbo_RsvResv
             m_objDS.Tables(0).Rows(m_lngCurrentRecord)("Notes") = Value
         End Set
     End Property
-    Public Property ReservedObjectID() As Short
+    Public Property ReservedObjectID() As Integer
         Get
             Return Val(m_objDS.Tables(0).Rows(m_lngCurrentRecord)("ReservedObjectID"))
         End Get
-        Set(ByVal Value As Short)
+        Set(ByVal Value As Integer)
             m_objDS.Tables(0).Rows(m_lngCurrentRecord)("ReservedObjectID") = Value
         End Set
     End Property
@@ -422,7 +422,7 @@ Public Class dbo_RsvResv
             Return m_objDS.GetXml()
         End Get
         Set(ByVal Value As String)
-            m_objDS.ReadXml(Value)
+            m_objDS.ReadXml(New IO.StringReader(Value))
         End Set
     End Property
 End Class

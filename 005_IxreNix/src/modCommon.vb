@@ -27,7 +27,7 @@ Module modCommon
             If pblnCheckNull = True Then
                 Select Case penumType
                     Case SqlDbType.Int, SqlDbType.SmallInt, SqlDbType.Bit
-                        If Int32.Parse(pvarValue.ToString) = 0 Then
+                        If Convert.ToInt32(pvarValue) = 0 Then
                             tParm.Value = System.DBNull.Value
                         End If
 

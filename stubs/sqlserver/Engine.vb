@@ -99,6 +99,7 @@ Public Class Session
     Public Identity As Object = DBNull.Value
     Private m_intRowCount As Integer
     Private Shared ReadOnly m_colParsed As New Dictionary(Of String, TSqlFragment)
+    Private m_objTransaction As SqliteConnection
 
     ''' <summary>Set by RETURN inside a procedure.</summary>
     Private Class ReturnSignal
@@ -121,6 +122,19 @@ Public Class Session
             Return m_intRowCount
         End Get
     End Property
+
+    ''' <summary>A transaction on the database's SQLite file, which every connection to it shares.</summary>
+    Public Sub BeginTransaction()
+        If m_objTransaction IsNot Nothing Then Throw New SqlServerError("This stand-in does not nest transactions.", 40000)
+        m_objTransaction = Db
+        Engine.Run(m_objTransaction, "BEGIN")
+    End Sub
+
+    Public Sub EndTransaction(ByVal blnCommit As Boolean)
+        If m_objTransaction Is Nothing Then Return
+        Engine.Run(m_objTransaction, If(blnCommit, "COMMIT", "ROLLBACK"))
+        m_objTransaction = Nothing
+    End Sub
 
     Private Shared Function Parse(ByVal strSql As String) As TSqlScript
         Dim objFragment As TSqlFragment = Nothing

@@ -1,6 +1,6 @@
 ' Stand-in for the SQL Server that holds the ELDELIX database: a TDS 7.4 server on 127.0.0.1 for
 ' System.Data.SqlClient (pre-login without encryption, SQL login, SQL batches and stored procedure
-' calls with OUTPUT parameters), running the T-SQL on SQLite through Engine.vb. On first start it
+' calls with OUTPUT parameters, transactions), running the T-SQL on SQLite through Engine.vb. On first start it
 ' runs eldelix-seed.sql, which creates the host's ELDELIX database.
 '   dotnet SqlServerStandIn.dll PORT DATAFOLDER LOGIN PASSWORD
 Imports System.Threading
@@ -40,10 +40,12 @@ Module Program
                     Dim bytStatus As Byte
                     Dim bytType As Byte
                     Dim bytMessage() As Byte = objTds.Receive(bytType, bytStatus)
-                    If bytMessage Is Nothing Then Return
-                    If (bytStatus And &H8) <> 0 Then objSession.Database = strLoginDatabase
                     Dim objReply As New TokenWriter
                     SyncLock Engine.Lock
+                        ' A closed or reset connection rolls back the transaction it left open.
+                        If bytMessage Is Nothing OrElse (bytStatus And &H8) <> 0 Then objSession.EndTransaction(False)
+                        If bytMessage Is Nothing Then Return
+                        If (bytStatus And &H8) <> 0 Then objSession.Database = strLoginDatabase
                         Select Case bytType
                             Case 1
                                 Batch(objSession, bytMessage, objReply)
@@ -51,6 +53,8 @@ Module Program
                                 Rpc(objSession, bytMessage, objReply)
                             Case 6
                                 objReply.Done(&HFD, &H20, 0)
+                            Case 14
+                                Transaction(objSession, bytMessage, objReply)
                             Case Else
                                 objReply.ErrorToken(New SqlServerError("This stand-in does not take TDS messages of type " & bytType & ".", 40000))
                                 objReply.Done(&HFD, &H2, 0)
@@ -124,6 +128,30 @@ Module Program
             For Each objResult As ResultSet In colResults
                 objReply.Results(objResult, &HFD)
             Next
+            objReply.ErrorToken(ex)
+            objReply.Done(&HFD, &H2, 0)
+        End Try
+    End Sub
+
+    ''' <summary>A transaction manager request: begin, commit or roll back the session's transaction.</summary>
+    Private Sub Transaction(ByVal objSession As Session, ByVal bytMessage() As Byte, ByVal objReply As TokenWriter)
+        Dim bytDescriptor() As Byte = BitConverter.GetBytes(1L)
+        Try
+            Select Case BitConverter.ToUInt16(bytMessage, BitConverter.ToInt32(bytMessage, 0))
+                Case 5
+                    objSession.BeginTransaction()
+                    objReply.TransactionChange(8, bytDescriptor, {})
+                Case 7
+                    objSession.EndTransaction(True)
+                    objReply.TransactionChange(9, {}, bytDescriptor)
+                Case 8
+                    objSession.EndTransaction(False)
+                    objReply.TransactionChange(10, {}, bytDescriptor)
+                Case Else
+                    Throw New SqlServerError("This stand-in takes only begin, commit and rollback transaction requests.", 40000)
+            End Select
+            objReply.Done(&HFD, 0, 0)
+        Catch ex As SqlServerError
             objReply.ErrorToken(ex)
             objReply.Done(&HFD, &H2, 0)
         End Try
@@ -311,6 +339,17 @@ Public Class TokenWriter
                         w.m_objWriter.Write(bytType)
                         w.BVarChar(strNew)
                         w.BVarChar(strOld)
+                    End Sub)
+    End Sub
+
+    ''' <summary>ENVCHANGE for a transaction begun (8), committed (9) or rolled back (10).</summary>
+    Public Sub TransactionChange(ByVal bytType As Byte, ByVal bytNew() As Byte, ByVal bytOld() As Byte)
+        Token(&HE3, Sub(w)
+                        w.m_objWriter.Write(bytType)
+                        w.m_objWriter.Write(CByte(bytNew.Length))
+                        w.m_objWriter.Write(bytNew)
+                        w.m_objWriter.Write(CByte(bytOld.Length))
+                        w.m_objWriter.Write(bytOld)
                     End Sub)
     End Sub
 

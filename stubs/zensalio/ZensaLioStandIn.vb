@@ -84,11 +84,10 @@ Module ZensaLioStandIn
             Case "Get_By_ID"
                 Return Rows(strService, intCompany, Function(r) Text(r, "ID") = Arg("lngID"))
             Case "Get_ForTotalFBO"
-                ' The events in the window not yet synced: dispatch reads EditSequence and
-                ' ForeignKey, the schedule EditSequence2 and ForeignKey2. A deleted event that
-                ' never reached ELDELIX has nothing to sync.
+                ' The events in the window not yet synced: dispatch reads EditSequence, the
+                ' schedule EditSequence2.
                 Dim strSide As String = If(CBool(Arg("blnDispatch")), "", "2")
-                Return Rows(strService, intCompany, Function(r) Text(r, "EditSequence" & strSide) = "" AndAlso Not (Text(r, "Deleted") = "1" AndAlso Text(r, "ForeignKey" & strSide) = "") _
+                Return Rows(strService, intCompany, Function(r) Text(r, "EditSequence" & strSide) = "" _
                     AndAlso Time(r, "StartDateTime") >= ToDate(Arg("strStartDateTime")) AndAlso Time(r, "StartDateTime") <= ToDate(Arg("strEndDateTime")))
             Case "ResetEditSequence"
                 For Each objRow As DataRow In m_objData.Tables(strService).Select("CompanyID = " & intCompany)
