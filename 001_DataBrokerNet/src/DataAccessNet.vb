@@ -129,7 +129,7 @@ Public Class DataAccessNet
             End If
         Catch ex As Exception
             ' Appends the method name to the exception source so the failing layer can be traced.
-            ex.Source = ex.Source & ("DataAccessNet.GetData")
+            ex.Source = ex.Source & "DataAccessNet.GetData"
             Throw ex
         Finally
             If lobjConnection.State = ConnectionState.Open Then
@@ -242,7 +242,7 @@ Public Class DataAccessNet
     ''' <summary>execute stored procedure in the current transaction, on its connection, or else on a new connection built from the connection string</summary>
     ''' <param name="pstrStoredProcedure">sp name</param>
     ''' <returns>sql parameter collection with output parameters set</returns>
-    Public Function ExecuteSP(ByVal pstrStoredProcedure As String) As System.Data.SqlClient.SqlParameterCollection
+    Public Function ExecuteSP(ByVal pstrStoredProcedure As String) As SqlParameterCollection
 
         Dim lobjCommand As New SqlCommand
         ' A command can join a transaction only on the transaction's own connection, which stays open
