@@ -66,10 +66,10 @@ Public Class Party
 	''' CurrentRecord does not move to the new row.
 	''' </summary>
 	Public Function AddNew()
-		Dim mobjRow As DataRow
+		Dim objRow As DataRow
 		
-		mobjRow = mobjTable.NewRow
-		mobjTable.Rows.Add(mobjRow)
+		objRow = mobjTable.NewRow
+		mobjTable.Rows.Add(objRow)
 	End Function
 
 #Region " Property Set/Let/Get's "

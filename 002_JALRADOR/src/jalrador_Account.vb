@@ -149,9 +149,9 @@ Public Class jalrador_Account
     ''' web user. Only Tables(0) is kept. Set CurrentRecord to 0 before reading.
     ''' </summary>
     Public Sub Get_By_UpdateDateTime(ByVal strUpdateDateTime As String, ByVal strWebUserID As String)
-        Dim mobjAccount As New com.zensalio.www.Account.Account
+        Dim wsAccount As New com.zensalio.www.Account.Account
         Try
-            mobjDS = mobjAccount.Get_ByUpdateDateTime(strUpdateDateTime, strWebUserID)
+            mobjDS = wsAccount.Get_ByUpdateDateTime(strUpdateDateTime, strWebUserID)
             mobjTable = mobjDS.Tables(0)
         Catch ex As Exception
             ' Appends this method's name to Source before rethrowing, so the failing wrapper can
@@ -166,9 +166,9 @@ Public Class jalrador_Account
     ''' replacing the current table.
     ''' </summary>
     Public Sub Get_By_EmptyEditSequence(ByVal strFromDateTime As String, ByVal strWebUserID As String)
-        Dim mobjAccount As New com.zensalio.www.Account.Account
+        Dim wsAccount As New com.zensalio.www.Account.Account
         Try
-            mobjDS = mobjAccount.Get_ByEmptyEditSequence(strFromDateTime, strWebUserID)
+            mobjDS = wsAccount.Get_ByEmptyEditSequence(strFromDateTime, strWebUserID)
             mobjTable = mobjDS.Tables(0)
         Catch ex As Exception
             ex.Source = ex.Source + " : jalradorAccount.Get_By_EmptyEditSequence"
@@ -181,9 +181,9 @@ Public Class jalrador_Account
     ''' the reset markers.
     ''' </summary>
     Public Function ResetEditSequence(ByVal strFromDateTime As String, ByVal strWebUserID As String) As Boolean
-        Dim mobjAccount As New com.zensalio.www.Account.Account
+        Dim wsAccount As New com.zensalio.www.Account.Account
         Try
-            ResetEditSequence = mobjAccount.ResetEditSequence(strFromDateTime, strWebUserID)
+            ResetEditSequence = wsAccount.ResetEditSequence(strFromDateTime, strWebUserID)
         Catch ex As Exception
             ex.Source = ex.Source + " : jalradorAccount.Get_By_ResetEditSequence"
             Throw ex
@@ -195,9 +195,9 @@ Public Class jalrador_Account
     ''' Afterwards, only properties whose columns exist in the type list will work.
     ''' </summary>
     Public Sub Get_PaymentTypes()
-        Dim mobjAccount As New com.zensalio.www.Account.Account
+        Dim wsAccount As New com.zensalio.www.Account.Account
         Try
-            mobjDS = mobjAccount.Get_PaymentTypes()
+            mobjDS = wsAccount.Get_PaymentTypes()
             mobjTable = mobjDS.Tables(0)
         Catch ex As Exception
             ex.Source = ex.Source + " : jalradorAccount.Get_PaymentTypes"
@@ -207,9 +207,9 @@ Public Class jalrador_Account
 
 
     Public Function Save(ByVal strWebUserID As String) As Boolean
-        Dim mobjAccount As New com.zensalio.www.Account.Account
+        Dim wsAccount As New com.zensalio.www.Account.Account
         Try
-            Save = mobjAccount.Save(mobjDS, strWebUserID)
+            Save = wsAccount.Save(mobjDS, strWebUserID)
         Catch ex As Exception
             ex.Source = ex.Source + " : jalradorAccount.Save"
             Throw ex

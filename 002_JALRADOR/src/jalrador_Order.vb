@@ -78,7 +78,7 @@ Public Class jalrador_Order
 
 	Public Property ItemDescription() As String
 		Get
-			ItemDescription = NullCheckString("ItemDescription").ToString
+			ItemDescription = NullCheckString("ItemDescription")
 		End Get
 		Set(ByVal Value As String)
 			mobjTable.Rows(mlngCurrentRecord).Item("ItemDescription") = Value
@@ -193,10 +193,10 @@ Public Class jalrador_Order
     ''' it to RecordCount - 1 to fill the new row. A table must be loaded first.
     ''' </summary>
     Public Function AddNew()
-        Dim mobjRow As DataRow
+        Dim objRow As DataRow
 
-        mobjRow = mobjTable.NewRow
-        mobjTable.Rows.Add(mobjRow)
+        objRow = mobjTable.NewRow
+        mobjTable.Rows.Add(objRow)
         If Not mobjDS Is Nothing Then
         End If
     End Function
@@ -206,9 +206,9 @@ Public Class jalrador_Order
     ''' Tables(0) is kept.
     ''' </summary>
     Public Sub Get_By_UpdateDateTime(ByVal strUpdateDateTime As String, ByVal strWebUserID As String)
-        Dim mobjOrder As New com.zensalio.www.Order.Order
+        Dim wsOrder As New com.zensalio.www.Order.Order
         Try
-            mobjDS = mobjOrder.Get_OrdersByUpdateDateTime(strUpdateDateTime, strWebUserID)
+            mobjDS = wsOrder.Get_OrdersByUpdateDateTime(strUpdateDateTime, strWebUserID)
             mobjTable = mobjDS.Tables(0)
         Catch ex As Exception
             ex.Source = ex.Source + " : jalradorOrder.Get_By_UpdateDateTime"
@@ -220,9 +220,9 @@ Public Class jalrador_Order
     ''' Loads orders the service returns with an empty EditSequence, replacing the current table.
     ''' </summary>
     Public Sub Get_By_EmptyEditSequence(ByVal strFromDateTime As String, ByVal strWebUserID As String)
-        Dim mobjOrder As New com.zensalio.www.Order.Order
+        Dim wsOrder As New com.zensalio.www.Order.Order
         Try
-            mobjDS = mobjOrder.Get_OrdersByEmptyEditSequence(strFromDateTime, strWebUserID)
+            mobjDS = wsOrder.Get_OrdersByEmptyEditSequence(strFromDateTime, strWebUserID)
             mobjTable = mobjDS.Tables(0)
         Catch ex As Exception
             ex.Source = ex.Source + " : jalradorOrder.Get_By_EmptyEditSequence"
@@ -234,9 +234,9 @@ Public Class jalrador_Order
     ''' Uses the same table as the order loaders, so item types replace any loaded orders.
     ''' </summary>
     Public Sub Get_Order_Item_Types(ByVal strWebUserID As String)
-        Dim mobjOrder As New com.zensalio.www.Order.Order
+        Dim wsOrder As New com.zensalio.www.Order.Order
         Try
-            mobjDS = mobjOrder.Get_Order_Item_Types(strWebUserID)
+            mobjDS = wsOrder.Get_Order_Item_Types(strWebUserID)
             mobjTable = mobjDS.Tables(0)
         Catch ex As Exception
             ex.Source = ex.Source + " : jalradorOrder.Get_Order_Item_Types"
@@ -245,9 +245,9 @@ Public Class jalrador_Order
     End Sub
 
     Public Function Save(ByVal strWebUserID As String) As Boolean
-        Dim mobjOrder As New com.zensalio.www.Order.Order
+        Dim wsOrder As New com.zensalio.www.Order.Order
         Try
-            Save = mobjOrder.Save(mobjDS, strWebUserID)
+            Save = wsOrder.Save(mobjDS, strWebUserID)
         Catch ex As Exception
             ex.Source = ex.Source + " : jalradorOrder.Save"
             Throw ex
@@ -258,9 +258,9 @@ Public Class jalrador_Order
     ''' Returns the service's result. The loaded rows are not refreshed.
     ''' </summary>
     Public Function ResetEditSequence(ByVal strFromDateTime As String, ByVal strWebUserID As String) As Boolean
-        Dim mobjOrder As New com.zensalio.www.Order.Order
+        Dim wsOrder As New com.zensalio.www.Order.Order
         Try
-            ResetEditSequence = mobjOrder.ResetEditSequence(strFromDateTime, strWebUserID)
+            ResetEditSequence = wsOrder.ResetEditSequence(strFromDateTime, strWebUserID)
         Catch ex As Exception
             ex.Source = ex.Source + " : jalradorOrder.ResetEditSequence"
             Throw ex

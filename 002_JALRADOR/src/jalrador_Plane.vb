@@ -775,38 +775,38 @@ Public Class jalrador_Plane
     ''' </summary>
     Public Function SaveCheckOutsBatchByForeignKeyELDELIX(ByVal objDS As DataSet, ByVal strWebUserID As String) As Boolean
         Dim wsPlane As New JALRADOR.com.zensalio.www.Plane.Plane
-        ' y is an Int16, so a table with more than 32767 rows overflows when y is incremented past
-        ' that value.
-        Dim i As Integer, y As Int16
-        Dim objDSTemp As DataSet
+        ' intRow is an Int16, so a table with more than 32767 rows overflows when intRow is
+        ' incremented past that value.
+        Dim intBatchCount As Integer, intRow As Int16
+        Dim objBatchDS As DataSet
         Dim blnResults As Boolean
         Try
-            y = 0
-            Dim objRows As Long
-            objRows = objDS.Tables(0).Rows.Count
+            intRow = 0
+            Dim lngRowCount As Long
+            lngRowCount = objDS.Tables(0).Rows.Count
             blnResults = True
-            ' Rows are sent in batches of at most 101, because i is incremented after each import
-            ' and the inner loop stops only once i passes 100. For 250 rows this makes three
-            ' calls, with 101, 101 and 48 rows. With no rows the loop never runs, nothing is sent
-            ' and True is returned.
-            Do While (y < objRows)
+            ' Rows are sent in batches of at most 101, because intBatchCount is incremented after
+            ' each import and the inner loop stops only once intBatchCount passes 100. For 250 rows
+            ' this makes three calls, with 101, 101 and 48 rows. With no rows the loop never runs,
+            ' nothing is sent and True is returned.
+            Do While (intRow < lngRowCount)
                 ' Clone copies only the schema, so each batch starts with an empty table of the
                 ' same shape.
-                objDSTemp = objDS.Clone()
-                i = 0
+                objBatchDS = objDS.Clone()
+                intBatchCount = 0
                 Do
-                    If y >= objRows Then
+                    If intRow >= lngRowCount Then
                         Exit Do
                     End If
                     ' ImportRow keeps the row's state and original values, so the service receives
                     ' each row as added, modified or unchanged, just as in the source table.
-                    objDSTemp.Tables(0).ImportRow(objDS.Tables(0).Rows(y))
-                    y = y + 1
-                    i = i + 1
-                Loop Until i > 100
+                    objBatchDS.Tables(0).ImportRow(objDS.Tables(0).Rows(intRow))
+                    intRow = intRow + 1
+                    intBatchCount = intBatchCount + 1
+                Loop Until intBatchCount > 100
                 ' Each call overwrites blnResults, so the value returned is the one from the last
                 ' batch sent.
-                blnResults = wsPlane.SaveCheckOutsBatchByForeignKeyELDELIX(objDSTemp, strWebUserID)
+                blnResults = wsPlane.SaveCheckOutsBatchByForeignKeyELDELIX(objBatchDS, strWebUserID)
             Loop
             Return blnResults
         Catch e As Exception

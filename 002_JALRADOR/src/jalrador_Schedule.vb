@@ -556,38 +556,38 @@ Public Class jalrador_Schedule
         Dim objJALRADOR_Schedule As New com.zensalio.www.Schedule.Schedule
         Dim objDS As DataSet
 
-        Dim intRow1 As Short
-        Dim intRow2 As Short
+        Dim intRow As Short
+        Dim intBatchCount As Short
         Dim intRowCount As Integer
         Dim blnRtn As Boolean = True
 
         Try
-            intRow1 = 0
+            intRow = 0
 
             intRowCount = mobjDS.Tables(0).Rows.Count
 
             ' Rows go to the service in batches. Each pass clones the schema, copies up to 101
             ' rows and sends them, so 250 rows make calls of 101, 101 and 48. An empty table makes
             ' no call and still returns True.
-            Do While intRow1 < intRowCount
+            Do While intRow < intRowCount
 
                 '> Copy structure
                 objDS = mobjDS.Clone()
 
                 ' The clone above starts with no rows on each pass, so no row is sent twice.
-                intRow2 = 0
+                intBatchCount = 0
 
                 Do
-                    If intRow1 < intRowCount Then
+                    If intRow < intRowCount Then
                         ' ImportRow keeps each row's RowState and original values, so a batch
                         ' carries the same pending changes as the source table. Only Tables(0) is
                         ' batched; any other table in the set goes out empty in every clone.
-                        objDS.Tables(0).ImportRow(mobjDS.Tables(0).Rows(intRow1))
+                        objDS.Tables(0).ImportRow(mobjDS.Tables(0).Rows(intRow))
 
-                        intRow1 = intRow1 + 1
+                        intRow = intRow + 1
 
-                        intRow2 = intRow2 + 1
-                        If intRow2 > 100 Then
+                        intBatchCount = intBatchCount + 1
+                        If intBatchCount > 100 Then
                             Exit Do
                         End If
                     Else
@@ -616,8 +616,8 @@ Public Class jalrador_Schedule
 
     Public Function SaveSetConfirmedForTotalFBO(ByVal objDS As DataSet, ByVal strWebUserID As String) As Boolean
 
-        Dim intRow1 As Integer
-        Dim intRow2 As Integer
+        Dim intRow As Integer
+        Dim intBatchCount As Integer
         Dim lngRowCount As Long
         Dim blnRtn As Boolean = True
 
@@ -626,26 +626,26 @@ Public Class jalrador_Schedule
         Try
 
             '> save changes
-            intRow1 = 0
+            intRow = 0
 
             lngRowCount = objDS.Tables(0).Rows.Count
             ' Batching works as in SaveForTotalFBO, 101 rows per call, but the rows come from the
             ' passed set, not the loaded one.
-            Do While intRow1 < lngRowCount
+            Do While intRow < lngRowCount
 
                 '> Copy structure
-                Dim objDS2 As DataSet = objDS.Clone()
+                Dim objBatchDS As DataSet = objDS.Clone()
 
-                intRow2 = 0
+                intBatchCount = 0
 
                 Do
-                    If intRow1 < lngRowCount Then
-                        objDS2.Tables(0).ImportRow(objDS.Tables(0).Rows(intRow1))
+                    If intRow < lngRowCount Then
+                        objBatchDS.Tables(0).ImportRow(objDS.Tables(0).Rows(intRow))
 
-                        intRow1 = intRow1 + 1
+                        intRow = intRow + 1
 
-                        intRow2 = intRow2 + 1
-                        If intRow2 > 100 Then
+                        intBatchCount = intBatchCount + 1
+                        If intBatchCount > 100 Then
                             Exit Do
                         End If
                     Else
@@ -654,7 +654,7 @@ Public Class jalrador_Schedule
                 Loop
 
                 '> save changes
-                If Not objJALRADOR_Schedule.SaveSetConfirmedForTotalFBO(objDS2, strWebUserID) Then blnRtn = False
+                If Not objJALRADOR_Schedule.SaveSetConfirmedForTotalFBO(objBatchDS, strWebUserID) Then blnRtn = False
 
             Loop
 
@@ -758,19 +758,19 @@ Public Class jalrador_Schedule
             mobjTable = mobjDS.Tables(0)
 
             '> Remove any duplicated sched rec
-            Dim intRowCount As Short
-            intRowCount = 0
+            Dim intRow As Short
+            intRow = 0
             ' Rows with ScheduleTypeID 6 or 7, or whose scheduled and scheduler party are the
             ' same, are removed in place. The index advances only when a row stays, because
             ' RemoveAt moves the next row into the current index.
-            Do While intRowCount < mobjDS.Tables(0).Rows.Count
-                If mobjDS.Tables(0).Rows(intRowCount).Item("ScheduleTypeID") = 6 _
-                            Or mobjDS.Tables(0).Rows(intRowCount).Item("ScheduleTypeID") = 7 _
-                            Or mobjDS.Tables(0).Rows(intRowCount).Item("ScheduledPartyID") _
-                            = mobjDS.Tables(0).Rows(intRowCount).Item("SchedulerPartyID") Then
-                    mobjDS.Tables(0).Rows.RemoveAt(intRowCount)
+            Do While intRow < mobjDS.Tables(0).Rows.Count
+                If mobjDS.Tables(0).Rows(intRow).Item("ScheduleTypeID") = 6 _
+                            Or mobjDS.Tables(0).Rows(intRow).Item("ScheduleTypeID") = 7 _
+                            Or mobjDS.Tables(0).Rows(intRow).Item("ScheduledPartyID") _
+                            = mobjDS.Tables(0).Rows(intRow).Item("SchedulerPartyID") Then
+                    mobjDS.Tables(0).Rows.RemoveAt(intRow)
                 Else
-                    intRowCount = intRowCount + 1
+                    intRow = intRow + 1
                 End If
             Loop
 
