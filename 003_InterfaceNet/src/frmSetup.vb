@@ -547,14 +547,14 @@ Public Class frmSetup
 #Region "cmdExecuteFullSync_Click()"
     Private Sub cmdExecuteFullSync_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExecuteFullSync.Click
 
-        Dim objApp As IxreNix.dboSync
+        Dim objSync As IxreNix.dboSync
         Dim blnSuccessfull As Boolean
-        Dim frmStatus As frmStatus
+        Dim objStatus As frmStatus
         Dim intLocationID As Integer
 
         'Create the object
-        objApp = New IxreNix.dboSync
-        frmStatus = New frmStatus
+        objSync = New IxreNix.dboSync
+        objStatus = New frmStatus
 
         Try
             ' Exit Sub here leaves the status window created but never shown.
@@ -563,7 +563,7 @@ Public Class frmSetup
             End If
 
             Cursor.Current = Cursors.WaitCursor
-            frmStatus.Show()
+            objStatus.Show()
             blnSuccessfull = True
             ' A location ID that is not numeric throws here, before any import starts. The catch
             ' then closes the status window.
@@ -571,9 +571,9 @@ Public Class frmSetup
 
             'Import Customers from ELDELIX to ZensaLio
             If chkSync0.Checked Then
-                frmStatus.lblFunction.Text = "Importing Customer From Total FBO to ZensaLio (Full)..."
+                objStatus.lblFunction.Text = "Importing Customer From Total FBO to ZensaLio (Full)..."
                 System.Windows.Forms.Application.DoEvents()
-                If objApp.ImportCustomersFromELDELIXToZensaLioNoCheck(intLocationID, False) Then
+                If objSync.ImportCustomersFromELDELIXToZensaLioNoCheck(intLocationID, False) Then
                     blnSuccessfull = True
                 Else
                     blnSuccessfull = False
@@ -591,9 +591,9 @@ Public Class frmSetup
 
             'Import Aircraft
             If chkSync1.Checked And blnSuccessfull Then
-                frmStatus.lblFunction.Text = "Importing Aircraft From Total FBO To ZensaLio..."
+                objStatus.lblFunction.Text = "Importing Aircraft From Total FBO To ZensaLio..."
                 System.Windows.Forms.Application.DoEvents()
-                blnSuccessfull = objApp.ImportAircraftFromELDELIXToZensaLio(CInt(txtLocationID.Text))
+                blnSuccessfull = objSync.ImportAircraftFromELDELIXToZensaLio(CInt(txtLocationID.Text))
                 If blnSuccessfull Then
                     g_varLastAircraftSyncTime = Now
                     g_objAppSettings.LastAircraftSyncTime = g_varLastAircraftSyncTime
@@ -603,9 +603,9 @@ Public Class frmSetup
 
             'Import Pilot Checkouts
             If chkSync2.Checked And blnSuccessfull Then
-                frmStatus.lblFunction.Text = "Importing Pilot Check Outs From Total FBO To ZensaLio..."
+                objStatus.lblFunction.Text = "Importing Pilot Check Outs From Total FBO To ZensaLio..."
                 System.Windows.Forms.Application.DoEvents()
-                blnSuccessfull = objApp.ImportPilotCheckOutsFromELDELIXToZensaLio(CLng(txtLocationID.Text))
+                blnSuccessfull = objSync.ImportPilotCheckOutsFromELDELIXToZensaLio(CLng(txtLocationID.Text))
                 If blnSuccessfull Then
                     g_varLastAircraftCheckOut = Now
                     g_objAppSettings.LastAircraftCheckOut = g_varLastAircraftCheckOut
@@ -616,17 +616,17 @@ Public Class frmSetup
             Cursor.Current = Cursors.Default
             ' If no box is checked, nothing is imported and this still reports success.
             If blnSuccessfull Then
-                frmStatus.lblFunction.Text = "Sync Successfull..."
-                frmStatus.cmdOk.Visible = True
+                objStatus.lblFunction.Text = "Sync Successfull..."
+                objStatus.cmdOk.Visible = True
             Else
-                frmStatus.lblFunction.Text = "Please correct problem(s) and try operation again..."
-                frmStatus.cmdOk.Visible = True
+                objStatus.lblFunction.Text = "Please correct problem(s) and try operation again..."
+                objStatus.cmdOk.Visible = True
             End If
 
         Catch oExcept As Exception
             ' The status window was shown before the imports, so it is closed on failure, leaving
             ' only the error box.
-            frmStatus.Close()
+            objStatus.Close()
             oExcept.Source = oExcept.Source & " :frmSetup.cmdExecuteFullSync"
             Call HandleError(oExcept)
             MsgBox("The following error has occured:" & oExcept.Message, MsgBoxStyle.Critical, "ELDELIX Connect")
@@ -638,14 +638,14 @@ Public Class frmSetup
 #Region "cmdExecuteClearTables_Click()"
     Private Sub cmdExecuteClearTables_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExecuteClearTables.Click
 
-        Dim objBitsPilot As IxreNix.dbo_Pilot
-        Dim objBitsPlane As IxreNix.dbo_Plane
+        Dim objPilot As IxreNix.dbo_Pilot
+        Dim objPlane As IxreNix.dbo_Plane
         Dim objDispatch As IxreNix.dbo_Disp
         Dim objSchedule As IxreNix.dbo_RsvResv
 
         'Create the object
-        objBitsPilot = New IxreNix.dbo_Pilot
-        objBitsPlane = New IxreNix.dbo_Plane
+        objPilot = New IxreNix.dbo_Pilot
+        objPlane = New IxreNix.dbo_Plane
         objDispatch = New IxreNix.dbo_Disp
         objSchedule = New IxreNix.dbo_RsvResv
 
@@ -656,21 +656,21 @@ Public Class frmSetup
             If chkClearPilotTable.Checked Then
 
                 'Delete the records
-                objBitsPilot.DeleteZensaLioLink(g_objAppSettings.ELDELIXConnectionString)
+                objPilot.DeleteZensaLioLink(g_objAppSettings.ELDELIXConnectionString)
 
             End If
 
             If chkClearPilotACTable.Checked Then
 
                 'Delete the records
-                objBitsPlane.DeleteZensaLioPilotAAFLink(g_objAppSettings.ELDELIXConnectionString)
+                objPlane.DeleteZensaLioPilotAAFLink(g_objAppSettings.ELDELIXConnectionString)
 
             End If
 
             If chkClearAircraftTable.Checked Then
 
                 'Delete the records
-                objBitsPlane.DeleteZensaLioAircraftLink(g_objAppSettings.ELDELIXConnectionString)
+                objPlane.DeleteZensaLioAircraftLink(g_objAppSettings.ELDELIXConnectionString)
 
             End If
 

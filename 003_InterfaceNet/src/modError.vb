@@ -26,9 +26,7 @@ Module modError
 
     Private Sub WriteToEventLog(ByVal objException As System.Exception)
 
-        Dim EventLogger As New System.Diagnostics.EventLog("Application")
-
-        EventLogger.WriteEntry("ZensaLio", Now & Space(5) & ExceptionMessage(objException) & Space(5) & objException.Source)
+        System.Diagnostics.EventLog.WriteEntry("ZensaLio", Now & Space(5) & ExceptionMessage(objException) & Space(5) & objException.Source)
 
     End Sub
 
