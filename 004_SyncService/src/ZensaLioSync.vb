@@ -105,10 +105,9 @@ Public Class ZensaLioSync
     Private Sub tmrInterval_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmrInterval.Elapsed
         Dim blnSucceeded As Boolean
         Dim blnSignedOn As Boolean
-        Dim objEventLog As New EventLog("Application")
-        Dim m_objWebUser As New JALRADOR.jalrador_Web_User
-        Dim m_strScheduleEndDate As String
-        Dim m_strScheduleStartDate As String
+        Dim objWebUser As New JALRADOR.jalrador_Web_User
+        Dim strScheduleEndDate As String
+        Dim strScheduleStartDate As String
 
         If Not Threading.Monitor.TryEnter(m_objTickLock) Then Exit Sub
         Try
@@ -136,7 +135,7 @@ Public Class ZensaLioSync
             If Now >= CDate(Format(Now, "Short Date") & " " & m_strSyncStartTime) And Now <= CDate(Format(Now, "Short Date") & " " & m_strSyncEndTime) Then
                 ' Login runs on every tick inside the window, and the new WebUserID is saved
                 ' before any sync step.
-                m_objAppSettings.WebUserID = m_objWebUser.Login(m_objAppSettings.SignOn, m_objAppSettings.Password)
+                m_objAppSettings.WebUserID = objWebUser.Login(m_objAppSettings.SignOn, m_objAppSettings.Password)
                 blnSignedOn = m_objAppSettings.WebUserID <> ""
                 m_objAppSettings.SaveState()
 
@@ -163,7 +162,7 @@ Public Class ZensaLioSync
                 ' time at once, so a later failure keeps the earlier stamps.
                 If m_blnSyncAircraft And blnSucceeded Then
                     If m_objELDELIX.ImportAircraftFromELDELIXToZensaLioPartial Then
-                        m_objAppSettings.LastAircraftSyncTime = (CStr(Now))
+                        m_objAppSettings.LastAircraftSyncTime = CStr(Now)
                         m_objAppSettings.SaveState()
                         blnSucceeded = True
                     Else
@@ -173,7 +172,7 @@ Public Class ZensaLioSync
 
                 If m_blnSyncAircraftMaintTimes And blnSucceeded Then
                     If m_objELDELIX.ImportAircraftMaintTimesFromZensaLioToELDELIX Then
-                        m_objAppSettings.LastAircraftMaintSyncTime = (CStr(Now))
+                        m_objAppSettings.LastAircraftMaintSyncTime = CStr(Now)
                         m_objAppSettings.SaveState()
                         blnSucceeded = True
                     Else
@@ -182,11 +181,11 @@ Public Class ZensaLioSync
                 End If
 
                 If m_blnSyncSchedule And blnSucceeded Then
-                    m_strScheduleStartDate = Format(m_objAppSettings.LastScheduleSyncTime, "Short Date")
-                    m_strScheduleEndDate = Format(DateAdd(DateInterval.Day, m_objAppSettings.ScheduleSyncDays, CDate(m_strScheduleStartDate)), "Short Date")
+                    strScheduleStartDate = Format(m_objAppSettings.LastScheduleSyncTime, "Short Date")
+                    strScheduleEndDate = Format(DateAdd(DateInterval.Day, m_objAppSettings.ScheduleSyncDays, CDate(strScheduleStartDate)), "Short Date")
                     If m_objELDELIX.ImportScheduleFromZensaLioToTotalFBO Then
                         ' Stored as CStr(Now), so the text follows the machine's culture.
-                        m_objAppSettings.LastScheduleSyncTime = (CStr(Now))
+                        m_objAppSettings.LastScheduleSyncTime = CStr(Now)
                         m_objAppSettings.SaveState()
                         blnSucceeded = True
                     Else
@@ -195,10 +194,10 @@ Public Class ZensaLioSync
                 End If
 
                 If m_blnSyncDispatch And blnSucceeded Then
-                    m_strScheduleStartDate = Format(m_objAppSettings.LastDispatchSyncTime, "Short Date")
-                    m_strScheduleEndDate = Format(DateAdd(DateInterval.Day, m_objAppSettings.DispatchSyncDays, CDate(m_strScheduleStartDate)), "Short Date")
+                    strScheduleStartDate = Format(m_objAppSettings.LastDispatchSyncTime, "Short Date")
+                    strScheduleEndDate = Format(DateAdd(DateInterval.Day, m_objAppSettings.DispatchSyncDays, CDate(strScheduleStartDate)), "Short Date")
                     If m_objELDELIX.ImportDispatchFromZensaLioToTotalFBO Then
-                        m_objAppSettings.LastDispatchSyncTime = (CStr(Now))
+                        m_objAppSettings.LastDispatchSyncTime = CStr(Now)
                         m_objAppSettings.SaveState()
                         blnSucceeded = True
                     Else
@@ -208,7 +207,7 @@ Public Class ZensaLioSync
 
                 If m_blnSyncPilotAircraftCheckOuts And blnSucceeded Then
                     If m_objELDELIX.ImportPilotCheckOutsFromELDELIXToZensaLioPartial Then
-                        m_objAppSettings.LastAircraftCheckOut = (CStr(Now))
+                        m_objAppSettings.LastAircraftCheckOut = CStr(Now)
                         m_objAppSettings.SaveState()
                         blnSucceeded = True
                     Else
@@ -235,7 +234,7 @@ Public Class ZensaLioSync
             ' The web user signed on by this tick is logged off whether the steps succeeded, failed
             ' or threw, before the next tick may run.
             Try
-                If blnSignedOn Then m_objWebUser.Logoff(m_objAppSettings.WebUserID)
+                If blnSignedOn Then objWebUser.Logoff(m_objAppSettings.WebUserID)
             Catch ex As Exception
                 ex.Source = ex.Source & " :SyncService.tmrInterval_Elapsed"
                 WriteToEventLog(ex)

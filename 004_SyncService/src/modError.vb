@@ -18,8 +18,6 @@ Friend Module modError
     ''' the service.
     ''' </summary>
     Public Sub WriteToEventLog(ByVal objException As System.Exception)
-        Dim objEventLog As New EventLog("Application")
-
         ' Each entry holds the time, the full message chain and the source, separated by five
         ' spaces.
         EventLog.WriteEntry("ZensaLioSync", Now & "     " & ExceptionMessage(objException) & "     " & objException.Source)
