@@ -108,19 +108,19 @@ Public Class dboSync
                                 ' PilotCertDate and PrivateDate empty. This reverses the mapping
                                 ' used when writing back to ELDELIX, so an ID 3 comes back as 3.
                                 If .RatingSolo <> 0 Then
-                                    objSPCustomer.PilotRatingID = 1
+                                    objSPCustomer.PilotRatingID = jalrador_Pilot.enumPilotRating.eStudent
                                     objSPCustomer.PrivateDate = ""
                                     objSPCustomer.CommercialDate = ""
                                     objSPCustomer.ATPDate = ""
                                 End If
                                 If .RatingPrivate <> 0 Then
-                                    objSPCustomer.PilotRatingID = 2
+                                    objSPCustomer.PilotRatingID = jalrador_Pilot.enumPilotRating.ePrivate
                                     objSPCustomer.PrivateDate = modCommon.CheckDateRange(.PilotCertDate)
                                     objSPCustomer.CommercialDate = ""
                                     objSPCustomer.ATPDate = ""
                                 End If
                                 If .RatingCommercial <> 0 Then
-                                    objSPCustomer.PilotRatingID = 3
+                                    objSPCustomer.PilotRatingID = jalrador_Pilot.enumPilotRating.eCommercial
                                     objSPCustomer.PrivateDate = ""
                                     objSPCustomer.CommercialDate = modCommon.CheckDateRange(.PilotCertDate)
                                     objSPCustomer.ATPDate = ""
@@ -135,7 +135,7 @@ Public Class dboSync
                                 ' PilotRatingID 0 is never stored. A pilot with no rating flag
                                 ' ends as 1, the same as a solo pilot.
                                 If objSPCustomer.PilotRatingID = 0 Then
-                                    objSPCustomer.PilotRatingID = 1
+                                    objSPCustomer.PilotRatingID = jalrador_Pilot.enumPilotRating.eStudent
                                 End If
                                 objSPCustomer.InstrumentRated = .RatingInstrument
                                 objSPCustomer.MEL = .RatingMultiEngine
@@ -294,21 +294,21 @@ Public Class dboSync
                                 If m_objAppSettings.SPControlsLicenseRatings Or blnAddCustomer Then
                                     objELDELIXCustomer.CertificateNumber = .LicenseNumber
                                     'Set default rating to Student by setting all pilot rating values to 0
-                                    If .PilotRatingID = 1 Then
+                                    If .PilotRatingID = jalrador_Pilot.enumPilotRating.eStudent Then
                                         objELDELIXCustomer.RatingSolo = 1
                                         objELDELIXCustomer.PilotCertDate = ""
                                         objELDELIXCustomer.RatingPrivate = 0
                                         objELDELIXCustomer.RatingCommercial = 0
                                         objELDELIXCustomer.RatingATP = 0
                                     End If
-                                    If .PilotRatingID = 2 Then
+                                    If .PilotRatingID = jalrador_Pilot.enumPilotRating.ePrivate Then
                                         objELDELIXCustomer.RatingSolo = 1
                                         objELDELIXCustomer.RatingPrivate = 1
                                         objELDELIXCustomer.PilotCertDate = .PrivateDate
                                         objELDELIXCustomer.RatingCommercial = 0
                                         objELDELIXCustomer.RatingATP = 0
                                     End If
-                                    If .PilotRatingID = 3 Then
+                                    If .PilotRatingID = jalrador_Pilot.enumPilotRating.eCommercial Then
                                         objELDELIXCustomer.RatingSolo = 1
                                         objELDELIXCustomer.RatingPrivate = 1
                                         objELDELIXCustomer.RatingCommercial = 1
@@ -372,7 +372,6 @@ Public Class dboSync
         Dim objSPCustomer As New JALRADOR.jalrador_Pilot
         Dim lngRecordCount As Integer
         Dim lngRecordsRead As Integer
-        Dim lngSPCustomerRecordCount As Integer
         Dim blnAddCustomer As Boolean
         Dim blnSavedSPList As Boolean
         Dim strForeignKey As String
@@ -403,7 +402,6 @@ Public Class dboSync
                     'Check to see if customer has been imported into the ZensaLio database
                     'by comparing the TotalFBO ID to the ZensaLio ForeignKey field value.
                     dtsSPCustomer = objSPCustomer.Get_By_ForeignKey_ELDELIX(strForeignKey, m_objAppSettings.WebUserID)
-                    lngSPCustomerRecordCount = CInt(0)
                     If dtsSPCustomer.Tables(0).Rows.Count > 0 Then
                         blnAddCustomer = False
                         objSPCustomer.CurrentRecord = objSPCustomer.RecordCount - 1
@@ -457,19 +455,19 @@ Public Class dboSync
                             objSPCustomer.LicenseNumber = .CertificateNumber
                             'Set default rating to Student
                             If .RatingSolo <> 0 Then
-                                objSPCustomer.PilotRatingID = 1
+                                objSPCustomer.PilotRatingID = jalrador_Pilot.enumPilotRating.eStudent
                                 objSPCustomer.PrivateDate = ""
                                 objSPCustomer.CommercialDate = ""
                                 objSPCustomer.ATPDate = ""
                             End If
                             If .RatingPrivate <> 0 Then
-                                objSPCustomer.PilotRatingID = 2
+                                objSPCustomer.PilotRatingID = jalrador_Pilot.enumPilotRating.ePrivate
                                 objSPCustomer.PrivateDate = .PilotCertDate
                                 objSPCustomer.CommercialDate = ""
                                 objSPCustomer.ATPDate = ""
                             End If
                             If .RatingCommercial <> 0 Then
-                                objSPCustomer.PilotRatingID = 3
+                                objSPCustomer.PilotRatingID = jalrador_Pilot.enumPilotRating.eCommercial
                                 objSPCustomer.PrivateDate = ""
                                 objSPCustomer.CommercialDate = .PilotCertDate
                                 objSPCustomer.ATPDate = ""
@@ -482,7 +480,7 @@ Public Class dboSync
                             End If
 
                             If objSPCustomer.PilotRatingID = 0 Then
-                                objSPCustomer.PilotRatingID = 1
+                                objSPCustomer.PilotRatingID = jalrador_Pilot.enumPilotRating.eStudent
                             End If
                             objSPCustomer.InstrumentRated = .RatingInstrument
                             objSPCustomer.MEL = .RatingMultiEngine
@@ -584,10 +582,8 @@ Public Class dboSync
     '* 04/02/04      Check if aircraft is marked as sold in TotalFBO
     '*=================================================================================================
     Public Function ImportAircraftFromELDELIXToZensaLio(ByVal lngLocationID As Integer) As Boolean
-        Dim rs1 As JALRADOR.jalrador_Plane
-        Dim rs2 As New JALRADOR.jalrador_Plane
+        Dim objSPPlane As New JALRADOR.jalrador_Plane
         Dim objELDELIXPlane As New dbo_Plane
-        Dim lngSPAircraftRecordCount As Integer
         Dim lngELDELIXAircraftRecordCount As Integer
         Dim blnSavedList As Boolean
         Dim strForeignKey As String
@@ -595,8 +591,7 @@ Public Class dboSync
 
         Try
             'Get list of aircraft currently in the ZensaLio database
-            Call rs2.Get_By_ForeignKey_ELDELIX("-1", m_objAppSettings.WebUserID)
-            lngSPAircraftRecordCount = rs2.RecordCount
+            Call objSPPlane.Get_By_ForeignKey_ELDELIX("-1", m_objAppSettings.WebUserID)
 
             'Get listing of aircraft from Totalfbo database
             If lngLocationID = 0 Then
@@ -612,35 +607,34 @@ Public Class dboSync
                 ' existing one. Planes with an empty AircraftNumber are left out.
                 If objELDELIXPlane.AircraftNumber <> "" Then
                     strForeignKey = objELDELIXPlane.AircraftNumber
-                    lngSPAircraftRecordCount = CInt(0)
                     'Create new record and add TotalFBO aircraft values to 
                     'the ZensaLio database
-                    rs2.AddNew()
-                    rs2.CurrentRecord = rs2.RecordCount - 1
-                    rs2.TailNumber = strForeignKey
+                    objSPPlane.AddNew()
+                    objSPPlane.CurrentRecord = objSPPlane.RecordCount - 1
+                    objSPPlane.TailNumber = strForeignKey
                     With objELDELIXPlane
-                        rs2.Make = .AircraftMake
-                        rs2.Model = .AircraftModel
-                        rs2.AircraftIdentifier = .AircraftType
+                        objSPPlane.Make = .AircraftMake
+                        objSPPlane.Model = .AircraftModel
+                        objSPPlane.AircraftIdentifier = .AircraftType
                         ' A value that fails these conversions throws before SaveList. Nothing
                         ' from this run is then saved, and the link rows stay.
-                        rs2.Rate = CType(.RentalListPrice, Decimal)
-                        rs2.BlockRate = CType(.RentalPrice1, Decimal)
-                        rs2.UsefulLoad = CStr(.UseFulLoad)
-                        rs2.BasicEmptyWeight = CStr(.EmptyWeight)
-                        rs2.Moment = CStr(.LongMoment)
-                        rs2.CurrentHobbs = CDec(.HobbsTime)
-                        rs2.Tach1 = CType(.Tach1, Decimal)
-                        rs2.ForeignKey = .AircraftID
-                        rs2.EditSequence = .AircraftID
-                        rs2.LocationID = .LocationID
-                        rs2.Deleted = 0
+                        objSPPlane.Rate = CType(.RentalListPrice, Decimal)
+                        objSPPlane.BlockRate = CType(.RentalPrice1, Decimal)
+                        objSPPlane.UsefulLoad = CStr(.UseFulLoad)
+                        objSPPlane.BasicEmptyWeight = CStr(.EmptyWeight)
+                        objSPPlane.Moment = CStr(.LongMoment)
+                        objSPPlane.CurrentHobbs = CDec(.HobbsTime)
+                        objSPPlane.Tach1 = CType(.Tach1, Decimal)
+                        objSPPlane.ForeignKey = .AircraftID
+                        objSPPlane.EditSequence = .AircraftID
+                        objSPPlane.LocationID = .LocationID
+                        objSPPlane.Deleted = 0
                     End With
                 End If
             Next
 
             'Save list is successfull clear TotalFBO migrated records
-            If rs2.SaveList(m_objAppSettings.WebUserID) Then
+            If objSPPlane.SaveList(m_objAppSettings.WebUserID) Then
                 If objELDELIXPlane.DeleteZensaLioAircraftLink(m_objAppSettings.ELDELIXConnectionString) Then
                     blnSavedList = True
                 End If
@@ -663,11 +657,8 @@ Public Class dboSync
     ''' holds AircraftID, never the tail number.
     ''' </summary>
     Public Function ImportAircraftFromELDELIXToZensaLioPartial() As Boolean
-        Dim rs As jalrador_Plane
-        Dim rs1 As New jalrador_Plane
-        Dim rs2 As New jalrador_Plane
+        Dim objSPPlane As New jalrador_Plane
         Dim objELDELIXPlane As New dbo_Plane
-        Dim lngSPAircraftRecordCount As Integer
         Dim lngELDELIXAircraftRecordCount As Integer
         Dim blnAddAircraft As Boolean
         Dim blnSavedList As Boolean
@@ -687,43 +678,42 @@ Public Class dboSync
                     strForeignKey = objELDELIXPlane.AircraftID
                     strAircraftNumber = objELDELIXPlane.AircraftNumber
                     'Check if aircraft already exists in the ZensaLio database
-                    dtsSPAircraft = rs1.Get_By_ForeignKey_ELDELIX(strForeignKey, m_objAppSettings.WebUserID)
-                    lngSPAircraftRecordCount = CInt(0)
+                    dtsSPAircraft = objSPPlane.Get_By_ForeignKey_ELDELIX(strForeignKey, m_objAppSettings.WebUserID)
                     If dtsSPAircraft.Tables(0).Rows.Count() > 0 Then
                         blnAddAircraft = False
-                        rs1.CurrentRecord = rs1.RecordCount - 1
+                        objSPPlane.CurrentRecord = objSPPlane.RecordCount - 1
                     Else
                         blnAddAircraft = True
                         'Create new record and add TotalFBO aircraft values to 
                         'the ZensaLio database
-                        rs1.AddNew()
-                        rs1.CurrentRecord = rs1.RecordCount - 1
+                        objSPPlane.AddNew()
+                        objSPPlane.CurrentRecord = objSPPlane.RecordCount - 1
                         ' Deleted is set only on new rows, so an SP plane already marked deleted
                         ' stays deleted when ELDELIX updates it.
-                        rs1.Deleted = 0
+                        objSPPlane.Deleted = 0
                     End If
                     With objELDELIXPlane
-                        rs1.TailNumber = strAircraftNumber
-                        rs1.Make = .AircraftMake
-                        rs1.Model = .AircraftModel
-                        rs1.AircraftIdentifier = .AircraftType
-                        rs1.Rate = CType(.RentalListPrice, Decimal)
-                        rs1.BlockRate = CType(.RentalPrice1, Decimal)
-                        rs1.UsefulLoad = CStr(.UseFulLoad)
-                        rs1.BasicEmptyWeight = CStr(.EmptyWeight)
-                        rs1.Moment = CStr(.LongMoment)
-                        rs1.CurrentHobbs = CDec(.HobbsTime)
-                        rs1.Tach1 = CType(.Tach1, Decimal)
-                        rs1.ForeignKey = .AircraftID
-                        rs1.EditSequence = .AircraftID
-                        rs1.LocationID = .LocationID
+                        objSPPlane.TailNumber = strAircraftNumber
+                        objSPPlane.Make = .AircraftMake
+                        objSPPlane.Model = .AircraftModel
+                        objSPPlane.AircraftIdentifier = .AircraftType
+                        objSPPlane.Rate = CType(.RentalListPrice, Decimal)
+                        objSPPlane.BlockRate = CType(.RentalPrice1, Decimal)
+                        objSPPlane.UsefulLoad = CStr(.UseFulLoad)
+                        objSPPlane.BasicEmptyWeight = CStr(.EmptyWeight)
+                        objSPPlane.Moment = CStr(.LongMoment)
+                        objSPPlane.CurrentHobbs = CDec(.HobbsTime)
+                        objSPPlane.Tach1 = CType(.Tach1, Decimal)
+                        objSPPlane.ForeignKey = .AircraftID
+                        objSPPlane.EditSequence = .AircraftID
+                        objSPPlane.LocationID = .LocationID
                     End With
                 End If
             Next
 
             'Save list is successfull clear TotalFBO migrated records
             If lngELDELIXAircraftRecordCount > 0 Then
-                If rs1.SaveList(m_objAppSettings.WebUserID) Then
+                If objSPPlane.SaveList(m_objAppSettings.WebUserID) Then
                     If objELDELIXPlane.DeleteZensaLioAircraftLink(m_objAppSettings.ELDELIXConnectionString) Then
                         blnSavedList = True
                     End If
@@ -757,9 +747,7 @@ Public Class dboSync
     '*=================================================================================================
     Public Function ImportAircraftMaintTimesFromZensaLioToELDELIX() As Boolean
         Dim objSPPlane As New JALRADOR.jalrador_Plane
-        Dim objELDELIXPlaneMaintLog As New jalrador_Plane
         Dim objELDELIXPlaneFlightLog As New dbo_Plane
-        Dim lngRecordCount As Long
         Dim lngLoop As Integer
         Dim dtsFlightLogRecord As System.Data.DataSet
         Dim blnSavedList As Boolean
@@ -774,7 +762,6 @@ Public Class dboSync
 
             ''Get all aircraft maint times from the ZensaLio database that have been edited
             Call objSPPlane.Get_By_EmptyEditSequenceAndUserID(m_objAppSettings.WebUserID)
-            lngRecordCount = objSPPlane.RecordCount
 
             lngLoop = 0
             Do While lngLoop < objSPPlane.RecordCount
@@ -858,7 +845,6 @@ Public Class dboSync
     Public Function ImportDispatchFromZensaLioToTotalFBO() As Boolean
         Dim objSPSchedule As New JALRADOR.jalrador_Schedule
         Dim objELDELIXDispatch As New dbo_Disp
-        Dim lngELDELIXSchedRecordCount As Long
         Dim blnSavedList As Boolean
         Dim lngLoop As Integer
         Dim lngLoop2 As Integer
@@ -877,10 +863,10 @@ Public Class dboSync
             ''Get the number of days difference between last schedule synchronization
             ''and today, if greater than 10 then lngDayCount is set to 10, otherwise it
             ''set to the difference.
-            If DateDiff("d", CDate(m_objAppSettings.LastDispatchSyncTime).ToString("MM/dd/yyyy"), Now.ToString("MM/dd/yyyy")) > CDbl(m_objAppSettings.DispatchSyncDays) Then
+            If DateDiff("d", CDate(m_objAppSettings.LastDispatchSyncTime).ToString("MM/dd/yyyy"), Now.ToString("MM/dd/yyyy")) > m_objAppSettings.DispatchSyncDays Then
                 lngDayCount = CInt(DateDiff("d", CDate(m_objAppSettings.LastDispatchSyncTime).ToString("MM/dd/yyyy"), Now.ToString("MM/dd/yyyy")))
             Else
-                lngDayCount = CInt(m_objAppSettings.DispatchSyncDays) - 1
+                lngDayCount = m_objAppSettings.DispatchSyncDays - 1
             End If
 
             'Get the date from where to start the next sychronization period by comparing
@@ -895,17 +881,16 @@ Public Class dboSync
 
             'Record the date range of the synchronization period by setting it 
             'to the last database migration table
-            m_objAppSettings.LastDispatchSyncTime = CStr(strEndDate)
+            m_objAppSettings.LastDispatchSyncTime = strEndDate
             m_objAppSettings.SaveState()
 
             'Get all schedule events marked for synchronization from the ZensaLio database
             Call objSPSchedule.Get_ForTotalFBODispatch(strStartDate, strEndDate, m_objAppSettings.WebUserID)
-            lngELDELIXSchedRecordCount = objSPSchedule.RecordCount
 
             lngLoop = 0
 
             Do While lngLoop < objSPSchedule.RecordCount
-                objSPSchedule.CurrentRecord = CInt(lngLoop)
+                objSPSchedule.CurrentRecord = lngLoop
 
                 If objSPSchedule.PilotID = "" Or objSPSchedule.PlaneID = "" Or (objSPSchedule.Deleted = 1 And objSPSchedule.ForeignKey = "") Then
                     ' A deleted event that never had a dispatch has nothing to sync either. lngLoop
@@ -980,7 +965,7 @@ Public Class dboSync
                     ' in the same order. That is why the deleted-event branch still adds a row.
                     lngLoop2 = 0
                     For lngLoop = 0 To objSPSchedule.RecordCount - 1
-                        objSPSchedule.CurrentRecord = CInt(lngLoop)
+                        objSPSchedule.CurrentRecord = lngLoop
                         If objSPSchedule.RowState() <> DataRowState.Deleted Then
                             objELDELIXDispatch.CurrentRecord = lngLoop2
 
@@ -1046,7 +1031,6 @@ Public Class dboSync
         Dim blnSuccessFlag As Boolean
         Dim objSPReservation As New JALRADOR.jalrador_Schedule
         Dim objELDELIXReservation As New dbo_RsvResv
-        Dim intInstructorID As Short
         Dim lngSchedCount As Long
         Dim strStartDate As String
         Dim strEndDate As String
@@ -1071,10 +1055,10 @@ Public Class dboSync
             ''Get the number of days difference between last schedule synchronization
             ''and today, if greater than 10 then lngDayCount is set to 10, otherwise it
             ''set to the difference.
-            If DateDiff("d", CDate(m_objAppSettings.LastScheduleSyncTime).ToString("MM/dd/yyyy"), Now.ToString("MM/dd/yyyy")) > CDbl(m_objAppSettings.ScheduleSyncDays) Then
+            If DateDiff("d", CDate(m_objAppSettings.LastScheduleSyncTime).ToString("MM/dd/yyyy"), Now.ToString("MM/dd/yyyy")) > m_objAppSettings.ScheduleSyncDays Then
                 lngDayCount = CInt(DateDiff("d", CDate(m_objAppSettings.LastScheduleSyncTime).ToString("MM/dd/yyyy"), Now.ToString("MM/dd/yyyy")))
             Else
-                lngDayCount = CInt(m_objAppSettings.ScheduleSyncDays) - 1
+                lngDayCount = m_objAppSettings.ScheduleSyncDays - 1
             End If
 
             'Get the date from where to start the next sychronization period by comparing
@@ -1091,7 +1075,7 @@ Public Class dboSync
 
             'Record the date range of the synchronization period by setting it 
             'to the last database migration table
-            m_objAppSettings.LastScheduleSyncTime = CStr(strEndDate)
+            m_objAppSettings.LastScheduleSyncTime = strEndDate
             m_objAppSettings.SaveState()
 
             'Get all schedule events marked for synchronization from the ZensaLio database

@@ -20,8 +20,7 @@ Public Class dbo_Disp
         ' with any rows it returns for ID -1. It is called for that effect, and it must come
         ' before the NewRow below.
         If m_objDS.Tables.Count = 0 Then
-            Dim objTemp As DataSet
-            objTemp = Get_By_ID(-1, m_objAppSettings.ELDELIXConnectionString)
+            Get_By_ID(-1, m_objAppSettings.ELDELIXConnectionString)
         End If
 
         ' objRow is ByRef, so a caller passing Nothing gets back the row created here and can fill

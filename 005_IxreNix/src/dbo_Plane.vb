@@ -89,7 +89,6 @@ Public Class dbo_Plane
         Dim objDA As DataAccessNet
         Dim params As SqlClient.SqlParameter()
         Dim colParams As SqlClient.SqlParameterCollection
-        Dim objParam As SqlClient.SqlParameter
         Dim strColumnName As String
         Dim strReturnValue As String
         Dim objAircraftID As Object
@@ -153,10 +152,8 @@ Public Class dbo_Plane
         Dim objDA As DataAccessNet
         Dim params As SqlClient.SqlParameter()
         Dim colParams As SqlClient.SqlParameterCollection
-        Dim objParam As SqlClient.SqlParameter
         Dim strColumnName As String
         Dim strReturnValue As String
-        Dim objAircraftID As Object
 
 
         Try

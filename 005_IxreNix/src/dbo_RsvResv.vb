@@ -56,7 +56,6 @@ Public Class dbo_RsvResv
     ''' </summary>
     Private Function BuildParamArray() As SqlParameter()
         Dim [ParamArray](10) As SqlParameter
-        Dim arParam() As SqlParameter
 
 
         [ParamArray](0) = BuildParameter("@ReturnValue", SqlDbType.Int, 4, ParameterDirection.Output, Nothing, False)
@@ -79,8 +78,7 @@ Public Class dbo_RsvResv
         [ParamArray](9) = BuildParameter("@RsvStatus", SqlDbType.SmallInt, 2, ParameterDirection.Input, m_objDS.Tables(0).Rows(m_lngCurrentRecord)("RsvStatus"), False)
         [ParamArray](10) = BuildParameter("@ReservedObjectIsAircraft", SqlDbType.Int, 4, ParameterDirection.Input, m_objDS.Tables(0).Rows(m_lngCurrentRecord)("ReservedObjectIsAircraft"), False)
 
-        arParam = [ParamArray]
-        BuildParamArray = arParam
+        BuildParamArray = [ParamArray]
 
     End Function
 
