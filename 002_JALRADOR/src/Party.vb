@@ -20,7 +20,7 @@ Public Class Party
     ''' <summary>
     ''' Held as Long but exposed as Integer, and converted with CInt on each row lookup.
     ''' </summary>
-    Private mintCurrentRecord As Long
+    Private mlngCurrentRecord As Long
     '-------------------------------------------------------------------------
     Sub New(ByRef objTable As DataTable)
         ' Shares the caller's DataTable object, so rows added here appear in the caller's table
@@ -78,28 +78,28 @@ Public Class Party
 		Get
 			' ID, TypeID and CompanyID read with no DBNull check, so set them on new rows before
 			' reading.
-			ID = mobjTable.Rows(CInt(mintCurrentRecord)).Item("ID")
+			ID = mobjTable.Rows(CInt(mlngCurrentRecord)).Item("ID")
 		End Get
 		Set(ByVal Value As Long)
-			mobjTable.Rows(CInt(mintCurrentRecord)).Item("ID") = Value
+			mobjTable.Rows(CInt(mlngCurrentRecord)).Item("ID") = Value
 		End Set
 	End Property
 
 	Public Property TypeID() As Int16
 		Get
-			TypeID = mobjTable.Rows(CInt(mintCurrentRecord)).Item("TypeID")
+			TypeID = mobjTable.Rows(CInt(mlngCurrentRecord)).Item("TypeID")
 		End Get
 		Set(ByVal Value As Int16)
-			mobjTable.Rows(CInt(mintCurrentRecord)).Item("TypeID") = Value
+			mobjTable.Rows(CInt(mlngCurrentRecord)).Item("TypeID") = Value
 		End Set
 	End Property
 
 	Public Property CompanyID() As Integer
 		Get
-			CompanyID = mobjTable.Rows(CInt(mintCurrentRecord)).Item("CompanyID")
+			CompanyID = mobjTable.Rows(CInt(mlngCurrentRecord)).Item("CompanyID")
 		End Get
 		Set(ByVal Value As Integer)
-			mobjTable.Rows(CInt(mintCurrentRecord)).Item("CompanyID") = Value
+			mobjTable.Rows(CInt(mlngCurrentRecord)).Item("CompanyID") = Value
 		End Set
 	End Property
 
@@ -111,10 +111,10 @@ Public Class Party
 
 	Public Property CurrentRecord() As Integer
 		Get
-			CurrentRecord = CInt(mintCurrentRecord)
+			CurrentRecord = CInt(mlngCurrentRecord)
 		End Get
 		Set(ByVal Value As Integer)
-			mintCurrentRecord = Value
+			mlngCurrentRecord = Value
 		End Set
 	End Property
 
