@@ -86,22 +86,22 @@ Public Class dbo_Disp
         Dim conData As DataAccessNet
         Dim cmdParams() As SqlClient.SqlParameter
         Dim colParams As SqlClient.SqlParameterCollection
-        Dim intParamCount As Int16
-        Dim intRecordCount As Int16
+        Dim intParam As Int16
+        Dim intRecord As Int16
         Dim strParamName As String
         Dim strParamValue As String
         Dim objPrimaryKey As Object
 
         Try
             'For each record in the dataset
-            For intRecordCount = 0 To m_objDS.Tables(0).Rows.Count - 1
+            For intRecord = 0 To m_objDS.Tables(0).Rows.Count - 1
                 'Set current record
-                m_lngCurrentRecord = intRecordCount
+                m_lngCurrentRecord = intRecord
                 'Get the parameter array
                 cmdParams = BuildParamArray()
                 ' The insert-or-update decision uses the same DispID = 0 test as BuildParamArray,
                 ' so the two must stay in step.
-                objPrimaryKey = m_objDS.Tables(0).Rows(intRecordCount)("DispID")
+                objPrimaryKey = m_objDS.Tables(0).Rows(intRecord)("DispID")
                 ' A new DataAccessNet is made for each row, so every row is sent as a separate
                 ' call.
                 conData = New DataAccessNet(m_objAppSettings.ELDELIXConnectionString)
@@ -113,13 +113,13 @@ Public Class dbo_Disp
                 'Dispose of object
                 conData = Nothing
                 'Examine output parameters
-                For intParamCount = 0 To colParams.Count - 1
-                    If colParams(intParamCount).Direction = ParameterDirection.Output Then
+                For intParam = 0 To colParams.Count - 1
+                    If colParams(intParam).Direction = ParameterDirection.Output Then
                         ' This strips the leading "@", for example "@DispID" becomes "DispID".
                         ' Every output parameter except ReturnValue must have a column of that
                         ' exact name.
-                        strParamName = Right(colParams(intParamCount).ParameterName, Len(colParams(intParamCount).ParameterName) - 1)
-                        strParamValue = colParams(intParamCount).Value
+                        strParamName = Right(colParams(intParam).ParameterName, Len(colParams(intParam).ParameterName) - 1)
+                        strParamValue = colParams(intParam).Value
                         If strParamName = "ReturnValue" Then
                             ' A nonzero return value stops the loop by raising an error numbered
                             ' with that value. Rows earlier in the table have already been sent by
@@ -134,7 +134,7 @@ Public Class dbo_Disp
                         Else
                             ' Writing the new DispID back means a second Save sends spUpdateDisp
                             ' for this row instead of inserting it again.
-                            m_objDS.Tables(0).Rows(intRecordCount).Item(strParamName) = strParamValue
+                            m_objDS.Tables(0).Rows(intRecord).Item(strParamName) = strParamValue
                         End If
                     End If
                 Next

@@ -124,8 +124,8 @@ Public Class dbo_Pilot
     ''' been sent. m_lngCurrentRecord is left pointing at the last row.
     ''' </summary>
     Public Function Save() As Boolean
-        Dim intAddCount As Short
-        Dim lngRecordCount As Short
+        Dim intParam As Short
+        Dim intRecord As Short
         Dim objDA As DataAccessNet
         Dim objRetColl As SqlParameterCollection
         Dim objParam() As SqlParameter
@@ -134,14 +134,14 @@ Public Class dbo_Pilot
         Dim strTempID As String
 
         Try
-            For lngRecordCount = 0 To m_objDS.Tables(0).Rows.Count - 1
+            For intRecord = 0 To m_objDS.Tables(0).Rows.Count - 1
                 ' BuildParamArray reads the row at m_lngCurrentRecord, so this index must be set
                 ' first.
-                m_lngCurrentRecord = lngRecordCount
+                m_lngCurrentRecord = intRecord
 
                 'Build our calling parameters
                 objParam = BuildParamArray()
-                strTempID = m_objDS.Tables(0).Rows(lngRecordCount).Item("PilotID")
+                strTempID = m_objDS.Tables(0).Rows(intRecord).Item("PilotID")
 
                 ' A new DataAccessNet is made for each row.
                 objDA = New DataAccessNet(m_objAppSettings.ELDELIXConnectionString)
@@ -153,12 +153,12 @@ Public Class dbo_Pilot
                 objDA = Nothing
 
                 'Only Checking the return parameters, 
-                For intAddCount = 0 To objRetColl.Count - 1
-                    If objRetColl.Item(intAddCount).Direction = ParameterDirection.Output Then
+                For intParam = 0 To objRetColl.Count - 1
+                    If objRetColl.Item(intParam).Direction = ParameterDirection.Output Then
                         ' Drops the leading "@", so "@PilotLnkID" becomes "PilotLnkID". That name
                         ' must match a column in the row for the write-back below.
-                        strKey = Right(objRetColl.Item(intAddCount).ParameterName, Len(objRetColl.Item(intAddCount).ParameterName) - 1)
-                        strValue = objRetColl.Item(intAddCount).Value
+                        strKey = Right(objRetColl.Item(intParam).ParameterName, Len(objRetColl.Item(intParam).ParameterName) - 1)
+                        strValue = objRetColl.Item(intParam).Value
                         If strKey = "ReturnValue" Then
                             ' Val gives 0 for success. Any nonzero result is treated as True and
                             ' raised as the error number.
@@ -175,7 +175,7 @@ Public Class dbo_Pilot
                         Else
                             ' Any output other than ReturnValue is written back into the column of
                             ' the same name, on the row just saved.
-                            m_objDS.Tables(0).Rows(lngRecordCount)(strKey) = strValue
+                            m_objDS.Tables(0).Rows(intRecord)(strKey) = strValue
                         End If
                     End If
                 Next
